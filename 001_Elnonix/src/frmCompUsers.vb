@@ -1,0 +1,213 @@
+Option Explicit On
+
+Imports C1.Win.C1FlexGrid
+
+Public Class frmCompUsers
+    Dim userSortOrder As String = "Ascending"
+    Dim userSortItem As String = "lname"
+    Dim cName As String = ""
+    Dim abFile As String = "contacts.xml"
+    Dim compsFile As String = "company.xml"
+    Dim compSchemaFile As String = "company.xsd"
+
+    Private Sub frmCompUsers_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+        SetupUserGrid()
+        SetupSelectedList()
+
+
+    End Sub
+    ''' <summary>
+    ''' Must be set before the form loads, since Load builds both lists from it.
+    ''' </summary>
+    Friend Property getCName As String
+        Get
+            Return cName
+        End Get
+        Set(value As String)
+            cName = value
+        End Set
+    End Property
+    Private Sub cmdOK_Click(sender As Object, e As EventArgs) Handles cmdOK.Click
+        Close()
+    End Sub
+
+    Private Sub cmdAddContact_Click(sender As Object, e As EventArgs) Handles cmdAddContact.Click
+
+        If fgAvailContacts.Rows.Selected.Count = 0 Then
+            MsgBox("Please select from the list of available contacts.", MsgBoxStyle.Information, "Analyst Data Exchange Address Book")
+        Else
+            For Each row As Row In fgAvailContacts.Rows.Selected
+                row("company") = cName
+            Next
+            SetupUserGrid()
+            SetupSelectedList()
+            ' SetupUserGrid resets the grid to every unassigned contact, so an active search is
+            ' run again.
+            If tbFind.Text.Length > 0 Then cmdFind.PerformClick()
+            abds.WriteXml(appPath + "\" + abFile)
+        End If
+
+
+    End Sub
+
+    Private Sub cmdDropContact_Click(sender As Object, e As EventArgs) Handles cmdDropContact.Click
+
+        If lbSelected.SelectedItems.Count = 0 Then
+            MsgBox("Please select from the list of " + cName + " contacts.", MsgBoxStyle.Information, "Analyst Data Exchange Address Book")
+        Else
+            Dim dropped As Boolean = False
+            Dim i As Integer = 0
+            For i = 0 To lbSelected.SelectedItems.Count - 1
+                Dim uname As String = lbSelected.SelectedItems(i)
+                Dim changeMade As Boolean = dropThisUser(uname)
+                abds.AcceptChanges()
+                If changeMade Then dropped = True ' we have complex situations of multiple matching names
+            Next
+            If dropped Then
+                abds.AcceptChanges()
+                abds.WriteXml(appPath + "\" + abFile)
+            End If
+            SetupUserGrid()
+            SetupSelectedList()
+
+        End If
+    End Sub
+
+    Private Function dropThisUser(ByVal uname As String) As Boolean
+        dropThisUser = False
+
+        Dim groupDataView As DataView = New DataView(abds.Tables(0))
+        ' Single quotes are doubled so the name stays one RowFilter literal, e.g. O'Neil becomes
+        ' 'O''Neil'.
+        groupDataView.RowFilter = "company = '" + Replace(cName, "'", "''") + "'"
+        groupDataView.Sort = userSortItem
+        Dim i As Integer = 0
+        Dim maxData As Integer = groupDataView.Count - 1
+        For i = 0 To maxData
+            If i <= maxData Then
+                ' Built the same way as the list entries at 389, so every contact with the same
+                ' full name in this company matches.
+                Dim confirmName As String = groupDataView(i)("fname") & " " & groupDataView(i)("lname")
+                If uname = confirmName Then
+                    If (CStr(groupDataView(i)("company"))) = cName Then
+                        groupDataView(i)("company") = ""
+                        dropThisUser = True
+                    End If
+
+                    ' Clearing company drops the row out of the filtered view, so the view
+                    ' shrinks. The For limit is fixed when the loop starts, so maxData is lowered
+                    ' and checked at 307 to keep the index inside the view.
+                    If dropThisUser Then maxData -= 1
+                End If
+            End If
+        Next
+
+    End Function
+
+
+    Private Sub SetupUserGrid()
+        Dim dsCount = abds.Tables(0).Rows.Count
+        lblCName.Text = cName
+
+        Dim groupDataView As DataView = New DataView(abds.Tables(0))
+
+        groupDataView.Sort = userSortItem
+
+        fgAvailContacts.DataSource = groupDataView
+
+        ' Both empty and null company count as unassigned, so the grid lists only contacts not yet
+        ' in any company.
+        groupDataView.RowFilter = "company = '' or company is null"
+
+        SetGroupUserGrid()
+    End Sub
+
+    Private Sub SetGroupUserGrid()
+
+        fgAvailContacts.AllowSorting = AllowSortingEnum.SingleColumn
+        fgAvailContacts.Cols(0).Visible = False
+        fgAvailContacts.Cols(1).Width = 80
+        fgAvailContacts.Cols(2).Width = 100
+        fgAvailContacts.Cols(3).Width = 200
+        'bank name is column 4 and is hidden
+        fgAvailContacts.Cols(4).Visible = False
+        fgAvailContacts.Cols(5).Width = 140
+
+        fgAvailContacts.Cols(6).Visible = False
+
+        fgAvailContacts(0, 1) = "First Name"
+        fgAvailContacts(0, 2) = "Last Name"
+        fgAvailContacts(0, 3) = "Email Address"
+        fgAvailContacts(0, 5) = "Company"
+
+
+        Dim rcount As Integer = fgAvailContacts.Rows.Count - 1
+        ' Column 8 is opened only long enough to write the counts, then editing is turned off at
+        ' 372.
+        fgAvailContacts.Cols(8).AllowEditing = True
+        Dim i As Integer
+        For i = 1 To rcount
+            Dim certs As String = ""
+            If Not IsDBNull(fgAvailContacts.Rows(i)(7)) Then certs = fgAvailContacts.Rows(i)(7)
+            Dim certcount As Integer = 0
+            If certs.Length > 0 Then
+                ' One count per pipe-separated entry, e.g. "A|B|C" gives 3. The length check keeps
+                ' an empty string at 0.
+                certcount = certs.Split("|").Count
+            End If
+            fgAvailContacts(i, 8) = certcount
+        Next i
+        ' Row 0 is the header and the loop ends with i at rcount + 1, so i - 1 is the data row
+        ' count, 0 when the grid is empty.
+        lblCompanyContactCount.Text = CStr(i - 1) + " Contacts"
+        fgAvailContacts.Cols(7).Visible = False ' Hide list of cert types
+        fgAvailContacts.Cols(8).Visible = False
+        fgAvailContacts.AllowEditing = False
+        fgAvailContacts.Refresh()
+    End Sub
+
+
+    Private Sub SetupSelectedList()
+        Dim groupDataView As DataView = New DataView(abds.Tables(0))
+        ' lblCName has a fixed 197-pixel width, so names over 15 characters get a smaller font.
+        If cName.Length > 15 Then
+            lblCName.Font = New Font("Microsoft Sans Serif", 10)
+            lblAvail.Font = New Font("Microsoft Sans Serif", 10)
+        End If
+        groupDataView.RowFilter = "company = '" + Replace(cName, "'", "''") + "'"
+        groupDataView.Sort = userSortItem
+        lbSelected.Items.Clear()
+        Dim i As Integer = 0
+        Dim uname As String = ""
+        For i = 0 To groupDataView.Count - 1
+            uname = groupDataView(i)("fname") & " " & groupDataView(i)("lname")
+            lbSelected.Items.Add(uname)
+        Next
+        lblSelContacts.Text = "Selected Contacts: " & lbSelected.Items.Count
+    End Sub
+
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles cmdFind.Click
+
+        Dim searchArg As String = Trim(tbFind.Text)
+
+        Dim count0 As Integer = abds.Tables(0).Rows.Count
+        Dim groupDataView As DataView = New DataView(abds.Tables(0))
+        groupDataView.Sort = userSortItem
+        If Not searchArg = "  " Then
+            Dim safeArg As String = Replace(searchArg, "'", "''")
+            groupDataView.RowFilter = "(fname like '%" + safeArg + "%' or lname like '%" + safeArg + "%' or ename like '%" + safeArg + "%') and (company = '' or company is null)"
+        End If
+
+        fgAvailContacts.DataSource = groupDataView
+        SetGroupUserGrid()
+
+        ' Rows.Count includes the header row.
+        Dim rowCount As Integer = fgAvailContacts.Rows.Count - 1
+        If rowCount = count0 Then
+            lblCompanyContactCount.Text = CStr(count0) + " Contacts"
+        Else
+            lblCompanyContactCount.Text = CStr(rowCount) + " of " + CStr(count0)
+        End If
+    End Sub
+End Class

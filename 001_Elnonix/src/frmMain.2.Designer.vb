@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmdCancel As System.Windows.Forms.Button
+    Friend WithEvents cmdOK As System.Windows.Forms.Button
+    Friend WithEvents tabAddType As System.Windows.Forms.TabControl
+    Friend WithEvents tpgUser As System.Windows.Forms.TabPage
+    Friend WithEvents cmdAdd As System.Windows.Forms.Button
+    Friend WithEvents cmdDrop As System.Windows.Forms.Button
+    Friend WithEvents tpgGroup As System.Windows.Forms.TabPage
+    Friend WithEvents cmdAddGroup As System.Windows.Forms.Button
+    Friend WithEvents cmdDropGroup As System.Windows.Forms.Button
+    Friend WithEvents fgUsers As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents fgGroupUsers As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents cmdExportAll As System.Windows.Forms.Button
+    Friend WithEvents cmdExportGroup As System.Windows.Forms.Button
+    Friend WithEvents tpgCompany As System.Windows.Forms.TabPage
+    Friend WithEvents lblFilterCompany As System.Windows.Forms.Label
+    Friend WithEvents lblFilterGroup As System.Windows.Forms.Label
+    Friend WithEvents lblFilter As System.Windows.Forms.Label
+    Friend WithEvents lblContactCount As System.Windows.Forms.Label
+    Friend WithEvents cmdEdit As System.Windows.Forms.Button
+    Friend WithEvents lblGroupContactCount As System.Windows.Forms.Label
+    Friend WithEvents lblGroupCount As System.Windows.Forms.Label
+    Friend WithEvents lbGroupList As System.Windows.Forms.ListBox
+    Friend WithEvents cmdEditGroup As System.Windows.Forms.Button
+    Friend WithEvents cmdEditGName As System.Windows.Forms.Button
+    Friend WithEvents lblCompanyContactCount As System.Windows.Forms.Label
+    Friend WithEvents lblCompanyCount As System.Windows.Forms.Label
+    Friend WithEvents lbCompany As System.Windows.Forms.ListBox
+    Friend WithEvents cmdEditCompany As System.Windows.Forms.Button
+    Friend WithEvents cmdEditCName As System.Windows.Forms.Button
+    Friend WithEvents cmdExportCompany As System.Windows.Forms.Button
+    Friend WithEvents fgCompanies As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents cmdAddCompany As System.Windows.Forms.Button
+    Friend WithEvents cmdDropCompany As System.Windows.Forms.Button
+    Friend WithEvents sfdExport As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents cMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmCompany As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmGroup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents panSend As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cmdClearSend As System.Windows.Forms.Button
+    Friend WithEvents cmdAddSendCompany As System.Windows.Forms.Button
+    Friend WithEvents cmdAddSendGroup As System.Windows.Forms.Button
+    Friend WithEvents cmdAddSendContact As System.Windows.Forms.Button
+    Friend WithEvents cmdFind As System.Windows.Forms.Button
+    Friend WithEvents tbFind As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lblEditoptions As System.Windows.Forms.Label
+    Friend WithEvents lblInstructions As System.Windows.Forms.Label
+    Friend WithEvents lblSendCount As System.Windows.Forms.Label
+    Friend WithEvents lbSend As System.Windows.Forms.ListBox
+    Friend WithEvents cmdSendDelete As System.Windows.Forms.Button
+    Friend WithEvents cmdEditSel As System.Windows.Forms.Button
+End Class
