@@ -55,7 +55,7 @@ Public Class C1FlexGrid
 
     Friend ReadOnly grid As New DataGridView
     Private view As DataView
-    Private shownRows As New List(Of DataRow)
+    Friend ReadOnly shownRows As New List(Of DataRow)
     Private columnCount As Integer = 1
     Private sortCol As Integer = 0
     Private sortAsc As Boolean = False
@@ -365,12 +365,18 @@ Public Class C1FlexGrid
     End Class
 End Class
 
+''' <summary>
+''' A grid row. A data row keeps the DataRow it showed when it was taken, so a list of selected
+''' rows still reaches the same contacts after an edit moves them in the view.
+''' </summary>
 Public Class Row
     Private ReadOnly owner As C1FlexGrid
+    Private ReadOnly data As DataRow
 
     Friend Sub New(ByVal owner As C1FlexGrid, ByVal index As Integer)
         Me.owner = owner
         Me.Index = index
+        If index > 0 AndAlso index <= owner.shownRows.Count Then data = owner.shownRows(index - 1)
     End Sub
 
     Public ReadOnly Property Index As Integer
@@ -386,19 +392,19 @@ Public Class Row
 
     Default Public Property Item(ByVal col As Integer) As Object
         Get
-            Return owner(Index, col)
+            Return If(data Is Nothing, owner(Index, col), data(col - 1))
         End Get
         Set(ByVal value As Object)
-            owner(Index, col) = value
+            If data Is Nothing Then owner(Index, col) = value Else data(col - 1) = value
         End Set
     End Property
 
     Default Public Property Item(ByVal colName As String) As Object
         Get
-            Return owner(Index, colName)
+            Return If(data Is Nothing, owner(Index, colName), data(colName))
         End Get
         Set(ByVal value As Object)
-            owner(Index, colName) = value
+            If data Is Nothing Then owner(Index, colName) = value Else data(colName) = value
         End Set
     End Property
 End Class
