@@ -337,6 +337,7 @@ Partial Public Class frmMain
     Private Sub SetupUserGrid()
         ' The label counts the rows of the table, not of the sorted view.
         Dim contactCount As Integer = abds.Tables(0).Rows.Count
+        abCount = contactCount
         lblContactCount.Text = CStr(contactCount) & " Contacts"
         Dim dv As New DataView(abds.Tables(0))
         ' The view is sorted by userSortItem, which is "lname" unless it is changed.
