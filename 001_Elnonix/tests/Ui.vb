@@ -63,7 +63,14 @@ Friend Module Ui
                 If pending.Count > 0 AndAlso pending.Peek().Match(top) Then
                     handled.Add(top)
                     Dim d As Dialog = pending.Dequeue()
-                    top.BeginInvoke(Sub() d.Act(top))
+                    top.BeginInvoke(Sub()
+                                        Try
+                                            d.Act(top)
+                                        Catch ex As Exception
+                                            unexpected.Add(ex.Message)
+                                            top.Close()
+                                        End Try
+                                    End Sub)
                     since = DateTime.Now
                 ElseIf (DateTime.Now - since).TotalSeconds > 10 Then
                     unexpected.Add(top.GetType().Name & " '" & top.Text & "'")

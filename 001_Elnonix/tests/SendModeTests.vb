@@ -1,0 +1,77 @@
+''' <summary>Send mode, where a calling program has the user pick recipients.</summary>
+Public Class SendModeTests
+    Implements IDisposable
+
+    Private ReadOnly folder As String = NewBook({
+        Contact("Ann", "Smith", "ann@x.com", "Acme", "Ops"),
+        Contact("Bob", "Jones", "bob@y.com", "Acme", "Ops|HR"),
+        Contact("Dee", "Wong", "dee@w.com", "Zed", "HR")}, {"HR", "Ops"}, {"Acme", "Zed"})
+    Private book As frmMain
+
+    Public Sub New()
+        Messages.Clear()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        book.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PickedContactsGroupsAndCompaniesAreReturned()
+        book = Open(folder, True, "a@x.com;bob@y.com")
+        Assert.Equal({"a@x.com", "bob@y.com"}, book.lbSend.Items.Cast(Of String))
+        Assert.Equal("2 Contact(s)", book.lblSendCount.Text)
+        Assert.Equal("Exit", book.cmdCancel.Text)
+
+        book.cmdAddSendGroup.PerformClick()
+        Assert.False(book.panSend.Visible)
+        Assert.Same(book.tpgGroup, book.tabAddType.SelectedTab)
+        book.lbGroupList.SelectedItem = "HR"
+        book.cmdOK.PerformClick()
+        Assert.True(book.panSend.Visible)
+        Assert.Equal({"a@x.com", "bob@y.com", "dee@w.com"}, book.lbSend.Items.Cast(Of String))
+
+        book.cmdAddSendContact.PerformClick()
+        SelectRows(book.fgUsers, "ann@x.com", "bob@y.com")
+        book.cmdOK.PerformClick()
+        book.cmdAddSendCompany.PerformClick()
+        book.lbCompany.SelectedItem = "Acme"
+        book.cmdOK.PerformClick()
+        Assert.Equal({"a@x.com", "bob@y.com", "dee@w.com", "ann@x.com"}, book.lbSend.Items.Cast(Of String))
+
+        book.cmdAddSendContact.PerformClick()
+        book.cmdCancel.PerformClick()
+        Assert.True(book.panSend.Visible)
+        Assert.Equal(4, book.lbSend.Items.Count)
+
+        book.lbSend.SelectedItem = "a@x.com"
+        book.cmdSendDelete.PerformClick()
+        book.lbSend.SelectedItem = "dee@w.com"
+        Run(Sub() book.cmdEditSel.PerformClick(), Expect(Of frmTextInput)(Sub(t)
+                                                                            t.tbTextInput.Text = "d2@w.com"
+                                                                            t.cmdOK.PerformClick()
+                                                                        End Sub))
+        book.lbSend.ClearSelected()
+        book.lbSend.SelectedItem = "ann@x.com"
+        Run(Sub() book.cmdEditSel.PerformClick(), Expect(Of frmTextInput)(Sub(t)
+                                                                            t.tbTextInput.Text = "not an address"
+                                                                            t.cmdOK.PerformClick()
+                                                                        End Sub))
+        book.cmdOK.PerformClick()
+        Assert.True(book.isValid)
+        Assert.Equal("bob@y.com;d2@w.com;ann@x.com", book.addStr)
+    End Sub
+
+    <Fact>
+    Public Sub EmptyListIsRefusedAndExitReturnsNothing()
+        book = Open(folder, True, "a@x.com")
+        book.cmdClearSend.PerformClick()
+        Assert.Equal("0 Contact(s)", book.lblSendCount.Text)
+        Run(Sub() book.cmdOK.PerformClick(), Answer("OK"))
+        Assert.Contains("No contacts have been selected.", Messages.Single())
+        Assert.True(book.Visible)
+        book.cmdCancel.PerformClick()
+        Assert.False(book.isValid)
+        Assert.True(book.IsDisposed)
+    End Sub
+End Class
