@@ -58,6 +58,21 @@ Public Class ContactTests
     End Sub
 
     <Fact>
+    Public Sub OldBookIntoAnEmptyBookKeepsOnlyCompleteContacts()
+        Dim folder As String = NewBook(Nothing)
+        File.WriteAllText(Path.Combine(folder, "aborg.xml"), "<contacts />")
+        File.WriteAllText(Path.Combine(folder, "addbook.xml"),
+            "<contacts><contact><fname>Carl</fname><lname>Black</lname><ename>carl@z.com</ename></contact>" &
+            "<contact><fname>Dee</fname><lname>Wong</lname></contact></contacts>")
+        book = Open(folder, Answer("OK"))
+        Assert.Contains("FName: Dee LName: Wong", Messages.Single())
+        Assert.Equal({"carl@z.com"}, Saved(folder).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ename"))))
+        Assert.Equal("1 Contacts", book.lblContactCount.Text)
+        Assert.True(File.Exists(Path.Combine(folder, "abalt.xml")))
+        Assert.False(File.Exists(Path.Combine(folder, "addbook.xml")))
+    End Sub
+
+    <Fact>
     Public Sub NewContactIsSaved()
         Dim folder As String = NewBook(two)
         book = Open(folder)
