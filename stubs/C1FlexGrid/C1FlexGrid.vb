@@ -289,7 +289,8 @@ Public Class C1FlexGrid
                 Return owner.grid.RowTemplate.Height
             End Get
             Set(ByVal value As Integer)
-                owner.grid.RowTemplate.Height = value
+                ' Never lower than the font needs: Mono leaves the text out of a row too low for it.
+                owner.grid.RowTemplate.Height = Math.Max(value, owner.grid.Font.Height + 6)
             End Set
         End Property
 
