@@ -17,6 +17,9 @@ Public Class StartTests
     Private ReadOnly book As String = Path.Combine(work, "book")
     Private ReadOnly builds As String = Path.Combine(work, "builds")
     Private ReadOnly started As New List(Of Process)
+    ' The book as the README gives it: absolute, with backslashes, since "/" starts an option and
+    ' Mono maps backslashes only in absolute paths. Process.Start reads "\" as one backslash.
+    Private ReadOnly bookArg As String = book.Replace("/", "\\")
 
     Public Sub New()
         Directory.CreateDirectory(book)
@@ -84,8 +87,10 @@ Public Class StartTests
 
     <Fact>
     Public Sub OpensTheAddressBookOnTheFolder()
-        Dim adx As Process = Start("ADXchkin.exe", "book")
+        File.WriteAllText(Path.Combine(book, "contacts.xml"), "<contacts><contact><fname>Ann</fname><lname>Smith</lname><ename>ann@x.com</ename></contact></contacts>")
+        Dim adx As Process = Start("ADXchkin.exe", bookArg)
         Assert.True(BookOpened())
+        Assert.Contains("ann@x.com", File.ReadAllText(Path.Combine(book, "contacts.xml")))
         Assert.False(adx.HasExited)
     End Sub
 
@@ -104,9 +109,7 @@ Public Class StartTests
         File.WriteAllText(Path.Combine(builds, "old.bin"), "old")
         StartUpdateServer(Build("ADX", "1.05", 11, "old.bin"), Build("ADX", "1.10", 12, "setup110.exe"), Build("ADXchkin", "1.03", 20, "newchkin.bin"))
 
-        ' Mono maps backslashes when it creates the downloads folder only in an absolute path;
-        ' Process.Start reads a backslash in the arguments as an escape, hence two.
-        Dim adx As Process = Start("ADXchkin.exe", book.Replace("/", "\\") & "/v 1.07/b ADX/chkin someone@example.com")
+        Dim adx As Process = Start("ADXchkin.exe", bookArg & "/v 1.07/b ADX/chkin someone@example.com")
         Assert.True(adx.WaitForExit(60000))
         Assert.Equal(File.ReadAllBytes(Path.Combine(builds, "setup110.exe")), File.ReadAllBytes(Path.Combine(book, "downloads", "setup110.exe")))
         Assert.Equal(newChkin, File.ReadAllBytes(Path.Combine(book, "downloads", "ADXchkin.exe")))
@@ -117,7 +120,7 @@ Public Class StartTests
     <Fact>
     Public Sub WithNoNewerBuildTheAddressBookOpens()
         StartUpdateServer(Build("ADX", "1.05", 11, "old.bin"))
-        Start("ADXchkin.exe", "book/v 1.07/b ADX/chkin someone@example.com")
+        Start("ADXchkin.exe", bookArg & "/v 1.07/b ADX/chkin someone@example.com")
         Assert.True(BookOpened())
         Assert.False(Directory.Exists(Path.Combine(book, "downloads")))
     End Sub
@@ -125,7 +128,7 @@ Public Class StartTests
     ''' <summary>With no service to ask, the error is shown; once it is answered the book opens.</summary>
     <Fact>
     Public Sub UnreachableServiceShowsTheStartupIssue()
-        Start("ADXchkin.exe", "book/v 1.07/b ADX/chkin someone@example.com")
+        Start("ADXchkin.exe", bookArg & "/v 1.07/b ADX/chkin someone@example.com")
         Dim window As String = ""
         Assert.True(WaitFor(Function()
                                 window = XDoTool("search --name ""ADX Startup Issue""")
