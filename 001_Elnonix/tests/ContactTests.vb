@@ -76,13 +76,7 @@ Public Class ContactTests
     Public Sub NewContactIsSaved()
         Dim folder As String = NewBook(two)
         book = Open(folder)
-        Run(Sub() book.cmdAdd.PerformClick(), Expect(Of frmUser)(
-            Sub(u)
-                u.tbFName.Text = "Cy"
-                u.tbLName.Text = "Doe"
-                u.tbEName.Text = "cy@d.com"
-                u.cmdOK.PerformClick()
-            End Sub))
+        Run(Sub() book.cmdAdd.PerformClick(), Filled("Cy", "Doe", "cy@d.com"))
         Assert.Equal("Cy", SavedContact(folder, "cy@d.com")("fname"))
         Assert.Equal({"cy@d.com", "bob@y.com", "ann@x.com"}, Shown(book.fgUsers))
         Assert.Equal("3 Contacts", book.lblContactCount.Text)
@@ -93,13 +87,7 @@ Public Class ContactTests
     Public Sub NewContactWithKnownEmailUpdatesIt()
         Dim folder As String = NewBook(two)
         book = Open(folder)
-        Run(Sub() book.cmdAdd.PerformClick(), Expect(Of frmUser)(
-            Sub(u)
-                u.tbFName.Text = "Annie"
-                u.tbLName.Text = "Smith"
-                u.tbEName.Text = "ann@x.com"
-                u.cmdOK.PerformClick()
-            End Sub))
+        Run(Sub() book.cmdAdd.PerformClick(), Filled("Annie", "Smith", "ann@x.com"))
         Assert.Equal(2, Saved(folder).Rows.Count)
         Assert.Equal("Annie", SavedContact(folder, "ann@x.com")("fname"))
     End Sub
@@ -257,6 +245,16 @@ Public Class ContactTests
         Assert.EndsWith("Email column not found", Messages.Single())
         Assert.Equal(2, Saved(folder).Rows.Count)
     End Sub
+
+    ''' <summary>The contact dialog, filled in and confirmed.</summary>
+    Private Function Filled(ByVal fname As String, ByVal lname As String, ByVal email As String) As Ui.Dialog
+        Return Expect(Of frmUser)(Sub(u)
+                                      u.tbFName.Text = fname
+                                      u.tbLName.Text = lname
+                                      u.tbEName.Text = email
+                                      u.cmdOK.PerformClick()
+                                  End Sub)
+    End Function
 
     Private Sub ClickHeader(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As Integer)
         Dim inner As DataGridView = grid.Controls.OfType(Of DataGridView).Single()

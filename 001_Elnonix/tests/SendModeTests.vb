@@ -46,20 +46,21 @@ Public Class SendModeTests
 
         book.lbSend.SelectedItem = "a@x.com"
         book.cmdSendDelete.PerformClick()
-        book.lbSend.SelectedItem = "dee@w.com"
-        Run(Sub() book.cmdEditSel.PerformClick(), Expect(Of frmTextInput)(Sub(t)
-                                                                            t.tbTextInput.Text = "d2@w.com"
-                                                                            t.cmdOK.PerformClick()
-                                                                        End Sub))
-        book.lbSend.ClearSelected()
-        book.lbSend.SelectedItem = "ann@x.com"
-        Run(Sub() book.cmdEditSel.PerformClick(), Expect(Of frmTextInput)(Sub(t)
-                                                                            t.tbTextInput.Text = "not an address"
-                                                                            t.cmdOK.PerformClick()
-                                                                        End Sub))
+        EditEntry("dee@w.com", "d2@w.com")
+        EditEntry("ann@x.com", "not an address")
         book.cmdOK.PerformClick()
         Assert.True(book.isValid)
         Assert.Equal("bob@y.com;d2@w.com;ann@x.com", book.addStr)
+    End Sub
+
+    ''' <summary>Selects the entry alone and changes it through Edit.</summary>
+    Private Sub EditEntry(ByVal entry As String, ByVal text As String)
+        book.lbSend.ClearSelected()
+        book.lbSend.SelectedItem = entry
+        Run(Sub() book.cmdEditSel.PerformClick(), Expect(Of frmTextInput)(Sub(t)
+                                                                            t.tbTextInput.Text = text
+                                                                            t.cmdOK.PerformClick()
+                                                                        End Sub))
     End Sub
 
     <Fact>
