@@ -247,7 +247,7 @@ Public Class C1FlexGrid
         If Not same Then
             grid.Columns.Clear()
             For Each n As String In names
-                grid.Columns(grid.Columns.Add(n, n)).SortMode = DataGridViewColumnSortMode.NotSortable
+                grid.Columns(grid.Columns.Add(n, If(view Is Nothing, "", n))).SortMode = DataGridViewColumnSortMode.NotSortable
             Next
         End If
         shownRows.Clear()
