@@ -8,10 +8,6 @@ Public Class ContactTests
     Private ReadOnly two As Object()() = {Contact("Ann", "Smith", "ann@x.com", "Acme", "A"), Contact("Bob", "Jones", "bob@y.com", "", "A|B")}
     Private book As frmMain
 
-    Public Sub New()
-        Messages.Clear()
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
         If book IsNot Nothing Then book.Dispose()
     End Sub

@@ -11,10 +11,6 @@ Public Class GroupCompanyTests
         Contact("Dee", "Wong", "dee@w.com", "Zed", "Sales|Ops")}, {"HR", "Ops", "Sales"}, {"Acme", "Zed"})
     Private ReadOnly book As frmMain = Open(folder)
 
-    Public Sub New()
-        Messages.Clear()
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
         book.Dispose()
     End Sub

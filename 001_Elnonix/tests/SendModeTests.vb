@@ -8,10 +8,6 @@ Public Class SendModeTests
         Contact("Dee", "Wong", "dee@w.com", "Zed", "HR")}, {"HR", "Ops"}, {"Acme", "Zed"})
     Private book As frmMain
 
-    Public Sub New()
-        Messages.Clear()
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
         book.Dispose()
     End Sub

@@ -13,7 +13,7 @@ Friend Module Ui
         Friend Act As Action(Of Form)
     End Class
 
-    ''' <summary>The "title: text" of each message box answered, in order.</summary>
+    ''' <summary>The "title: text" of each message box the last step answered, in order.</summary>
     Friend ReadOnly Messages As New List(Of String)
 
     Friend Function Expect(Of T As Form)(ByVal act As Action(Of T)) As Dialog
@@ -50,6 +50,7 @@ Friend Module Ui
     ''' that is not expected is closed and fails the test.
     ''' </summary>
     Friend Sub Run(ByVal [step] As Action, ParamArray ByVal dialogs() As Dialog)
+        Messages.Clear()
         Dim pending As New Queue(Of Dialog)(dialogs)
         Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         Dim handled As New HashSet(Of Form)
