@@ -33,7 +33,9 @@ Partial Public Class frmMain
                 If iCount = 0 Then
                     abds.ReadXml(appPath + "\" + abFilex)
                     Dim j As Integer = 0
-                    For j = 0 To abds.Tables(0).Rows.Count - 1
+                    ' From the last row down: a deleted row that was only just read is removed at
+                    ' once, and the rows not yet visited keep their indexes.
+                    For j = abds.Tables(0).Rows.Count - 1 To 0 Step -1
                         Dim contactError As Boolean = False
                         Dim repl As String = ""
                         ' go thru the contact file verifying all is good
@@ -64,7 +66,8 @@ Partial Public Class frmMain
                     Dim j As Integer = 0
                     For j = 0 To c1ds.Tables(0).Rows.Count - 1
                         Dim ename As String
-                        ename = c1ds.Tables(0).Rows(j)("ename")
+                        ' A missing email reads as "", so the row is reported as missing data below.
+                        ename = c1ds.Tables(0).Rows(j)("ename").ToString()
                         Dim contactFound As Boolean = False
                         ' Matching on email is exact and case-sensitive here. A contact already in
                         ' the book is skipped silently and is not listed as rejected.

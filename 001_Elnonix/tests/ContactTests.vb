@@ -39,6 +39,7 @@ Public Class ContactTests
         Dim folder As String = NewBook({Contact("Ann", "Smith", "ann@x.com")})
         File.WriteAllText(Path.Combine(folder, "addbook.xml"),
             "<contacts><contact><fname>Ann</fname><lname>Smith</lname><ename>ann@x.com</ename></contact>" &
+            "<contact><fname>Eve</fname><lname>Ray</lname></contact>" &
             "<contact><fname>Carl</fname><lname>Black</lname><ename>carl@z.com</ename></contact>" &
             "<contact><fname>Dee</fname><ename>dee@z.com</ename></contact></contacts>")
         File.WriteAllText(Path.Combine(folder, "group.xml"),
@@ -46,6 +47,7 @@ Public Class ContactTests
         book = Open(folder, Answer("OK"))
         Assert.Contains("were not imported", Messages.Single())
         Assert.Contains("dee@z.com", Messages.Single())
+        Assert.Contains("FName: Eve LName: Ray", Messages.Single())
         Assert.Equal({"carl@z.com", "ann@x.com"}, Shown(book.fgUsers))
         Assert.Equal("Team", SavedContact(folder, "carl@z.com")("groups"))
         Assert.Equal("Team", SavedContact(folder, "ann@x.com")("groups"))
@@ -59,11 +61,12 @@ Public Class ContactTests
         File.WriteAllText(Path.Combine(folder, "aborg.xml"), "<contacts />")
         File.WriteAllText(Path.Combine(folder, "addbook.xml"),
             "<contacts><contact><fname>Carl</fname><lname>Black</lname><ename>carl@z.com</ename></contact>" &
-            "<contact><fname>Dee</fname><lname>Wong</lname></contact></contacts>")
+            "<contact><fname>Dee</fname><ename>dee@z.com</ename></contact>" &
+            "<contact><fname>Eve</fname><lname>Ray</lname><ename>eve@z.com</ename></contact></contacts>")
         book = Open(folder, Answer("OK"))
-        Assert.Contains("FName: Dee LName: Wong", Messages.Single())
-        Assert.Equal({"carl@z.com"}, Saved(folder).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ename"))))
-        Assert.Equal("1 Contacts", book.lblContactCount.Text)
+        Assert.Contains("FName: Dee LName:  Email: dee@z.com", Messages.Single())
+        Assert.Equal({"carl@z.com", "eve@z.com"}, Saved(folder).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ename"))))
+        Assert.Equal("2 Contacts", book.lblContactCount.Text)
         Assert.True(File.Exists(Path.Combine(folder, "abalt.xml")))
         Assert.False(File.Exists(Path.Combine(folder, "addbook.xml")))
     End Sub
