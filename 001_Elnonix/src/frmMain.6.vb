@@ -351,7 +351,9 @@ Partial Public Class frmMain
                                                         ' sequence. If the stored groups are "X|A|B" and the
                                                         ' import lists "A;B", then "|A|B" is found and
                                                         ' nothing changes. Any other combination is appended
-                                                        ' in full.
+                                                        ' in full, without the leading "|" when the contact
+                                                        ' has no groups yet.
+                                                        If u.groups.Length = 0 Then sAddGroups = sAddGroups.Substring(1)
                                                         If u.groups.IndexOf(sAddGroups) = -1 Then
                                                             u.groups &= sAddGroups
                                                             u.grpcount += skCount
