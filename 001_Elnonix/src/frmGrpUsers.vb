@@ -189,12 +189,12 @@ Public Class frmGrpUsers
                     ' removing B from "A|B|C" leaves "A|C", and from "B|C" leaves "C".
                     If Groups.StartsWith(gName & "|") Then
                         'removing the first group
-                        Groups = Groups.Replace(gName & "|", "")
+                        Groups = Groups.Substring(gName.Length + 1)
                         dv(iRow)("groups") = Groups
                         statusFlag = True
                     ElseIf Groups.EndsWith("|" & gName) Then
                         'Removing the last group
-                        Groups = Groups.Replace("|" & gName, "")
+                        Groups = Groups.Substring(0, Groups.Length - gName.Length - 1)
                         dv(iRow)("groups") = Groups
                         statusFlag = True
                     ElseIf Groups.IndexOf("|" & gName & "|") > -1 Then

@@ -298,11 +298,11 @@ Partial Public Class frmMain
                                 ' example, renaming Ops to Team turns "Sales|Ops|HR" into
                                 ' "Sales|Team|HR".
                                 If curvalue.StartsWith(curGroup & "|") Then
-                                    curvalue = curvalue.Replace(curGroup & "|", newGroup & "|")
+                                    curvalue = newGroup & curvalue.Substring(curGroup.Length)
                                     abds.Tables(0).Rows(iCtr).Item("groups") = curvalue
                                     needSave = True
                                 ElseIf curvalue.EndsWith("|" & curGroup) Then
-                                    curvalue = curvalue.Replace("|" & curGroup, "|" & newGroup)
+                                    curvalue = curvalue.Substring(0, curvalue.Length - curGroup.Length) & newGroup
                                     abds.Tables(0).Rows(iCtr).Item("groups") = curvalue
                                     needSave = True
                                 ElseIf curvalue.IndexOf("|" & curGroup & "|") > -1 Then
@@ -368,11 +368,11 @@ Partial Public Class frmMain
                     ' Removes the name along with one separator. For example, dropping Ops gives
                     ' "Sales|HR" from "Sales|Ops|HR", and "HR" from "Ops|HR".
                     If curvalue.StartsWith(curGroup & "|") Then
-                        curvalue = curvalue.Replace(curGroup & "|", "")
+                        curvalue = curvalue.Substring(curGroup.Length + 1)
                         abds.Tables(0).Rows(iCtr).Item("groups") = curvalue
                         needSave = True
                     ElseIf curvalue.EndsWith("|" & curGroup) Then
-                        curvalue = curvalue.Replace("|" & curGroup, "")
+                        curvalue = curvalue.Substring(0, curvalue.Length - curGroup.Length - 1)
                         abds.Tables(0).Rows(iCtr).Item("groups") = curvalue
                         needSave = True
                     ElseIf curvalue.IndexOf("|" & curGroup & "|") > -1 Then

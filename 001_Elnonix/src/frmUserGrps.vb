@@ -54,10 +54,10 @@ Public Class frmUserGrps
         Dim gn As String
         For i = 0 To gTotalCount - 1
             gn = groupsds.Tables(0).Rows(i).Item("gName")
-            ' A name is already selected if it is a whole entry of the pipe-joined list: followed
-            ' by "|", last after "|", or the only entry. With gNames "Home|Work", both Home and
-            ' Work stay out of Available.
-            If gNames.IndexOf(gn & "|") > -1 OrElse gNames.EndsWith("|" & gn) OrElse gNames = gn Then
+            ' A name is already selected if it is a whole entry of the pipe-joined list: first,
+            ' between two "|", last after "|", or the only entry. With gNames "Home|Work", both
+            ' Home and Work stay out of Available, and "DevOps|Work" leaves Ops in it.
+            If gNames.StartsWith(gn & "|") OrElse gNames.IndexOf("|" & gn & "|") > -1 OrElse gNames.EndsWith("|" & gn) OrElse gNames = gn Then
             Else
                 lbGroups.Items.Add(gn)
             End If

@@ -173,4 +173,45 @@ Public Class GroupCompanyTests
         Assert.Contains("Z", Names("groups", "gname"))
         Assert.Equal({"Ann Smith", "HR", "Ops", "Z"}, File.ReadAllLines(csv))
     End Sub
+
+    ''' <summary>Ops stands inside DevOps and Sales inside PreSales: each job changes only the whole entry.</summary>
+    <Fact>
+    Public Sub GroupNamesInsideOtherNamesAreLeftAlone()
+        Dim nested As String = NewBook({
+            Contact("Ann", "Smith", "ann@x.com", "", "Ops|DevOps|Sales"),
+            Contact("Bob", "Jones", "bob@y.com", "", "Sales|PreSales|Ops"),
+            Contact("Cid", "Ray", "cid@r.com", "", "Ops|DevOps"),
+            Contact("Dee", "Wong", "dee@w.com", "", "DevOps|Sales")}, {"Sales", "PreSales", "Ops", "DevOps"})
+        Using other As frmMain = Open(nested)
+            Dim available As String() = Nothing
+            SelectRows(other.fgUsers, "dee@w.com")
+            Run(Sub() other.cmdEdit.PerformClick(),
+                Expect(Of frmUser)(Sub(u)
+                                       u.cmdEditGroups.PerformClick()
+                                       u.cmdCancel.PerformClick()
+                                   End Sub),
+                Expect(Of frmUserGrps)(Sub(g)
+                                           available = g.lbGroups.Items.Cast(Of String).ToArray()
+                                           g.cmdOK.PerformClick()
+                                       End Sub))
+            Assert.Equal({"Ops", "PreSales"}, available)
+
+            other.tabAddType.SelectedTab = other.tpgGroup
+            other.lbGroupList.SelectedItem = "Ops"
+            Run(Sub() other.cmdEditGroup.PerformClick(), Expect(Of frmGrpUsers)(
+                Sub(g)
+                    g.lbSelected.SelectedItem = "Ann Smith"
+                    g.cmdDropContact.PerformClick()
+                    g.cmdOK.PerformClick()
+                End Sub))
+            Assert.Equal("DevOps|Sales", SavedContact(nested, "ann@x.com")("groups"))
+
+            other.lbGroupList.SelectedItem = "Ops"
+            Run(Sub() other.cmdEditGName.PerformClick(), NewName("Staff"))
+            other.lbGroupList.SelectedItem = "Sales"
+            Run(Sub() other.cmdDropGroup.PerformClick(), Answer("OK"))
+            Assert.Equal({"DevOps", "PreSales|Staff", "Staff|DevOps", "DevOps"},
+                         {"ann@x.com", "bob@y.com", "cid@r.com", "dee@w.com"}.Select(Function(e) CStr(SavedContact(nested, e)("groups"))))
+        End Using
+    End Sub
 End Class
