@@ -35,11 +35,6 @@ Public Class SendModeTests
         book.cmdOK.PerformClick()
         Assert.Equal({"a@x.com", "bob@y.com", "dee@w.com", "ann@x.com"}, book.lbSend.Items.Cast(Of String))
 
-        book.cmdAddSendContact.PerformClick()
-        book.cmdCancel.PerformClick()
-        Assert.True(book.panSend.Visible)
-        Assert.Equal(4, book.lbSend.Items.Count)
-
         book.lbSend.SelectedItem = "a@x.com"
         book.cmdSendDelete.PerformClick()
         EditEntry("dee@w.com", "d2@w.com")
@@ -57,6 +52,36 @@ Public Class SendModeTests
                                                                             t.tbTextInput.Text = text
                                                                             t.cmdOK.PerformClick()
                                                                         End Sub))
+    End Sub
+
+    ''' <summary>
+    ''' Shown modally, as a calling program shows it, with Cancel clicked by the mouse: the pick view
+    ''' goes back to the send list and the book stays open.
+    ''' </summary>
+    <Fact>
+    Public Sub CancelInAPickViewReturnsToTheSendList()
+        book = New frmMain With {.addStr = "a@x.com", .setPath = folder, .setType = True}
+        Dim afterCancel As Object() = Nothing
+        Dim later As New Timer With {.Interval = 1500}
+        AddHandler later.Tick, Sub()
+                                   later.Stop()
+                                   afterCancel = {book.Visible, book.panSend.Visible, book.cmdCancel.Text, book.lbSend.Items.Count}
+                                   book.cmdOK.PerformClick()
+                                   ' A pick view that the click missed takes this first OK; the second closes.
+                                   If book.Visible Then book.cmdOK.PerformClick()
+                               End Sub
+        Run(Sub() book.ShowDialog(), Expect(Of frmMain)(
+            Sub(f)
+                f.cmdAddSendContact.PerformClick()
+                SelectRows(f.fgUsers, "dee@w.com")
+                Dim middle As Drawing.Point = f.cmdCancel.PointToScreen(New Drawing.Point(f.cmdCancel.Width \ 2, f.cmdCancel.Height \ 2))
+                Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} click 1", middle.X, middle.Y)) With {.UseShellExecute = False}).WaitForExit()
+                later.Start()
+            End Sub))
+        later.Dispose()
+        Assert.Equal({True, True, "Exit", 1}, afterCancel)
+        Assert.True(book.isValid)
+        Assert.Equal("a@x.com", book.addStr)
     End Sub
 
     <Fact>
