@@ -94,12 +94,7 @@ Public Class frmMain
                                     End If
                                     Me.Close() ' Task complete
                                     Exit Sub
-                                Else
-                                    Me.Close()
                                 End If
-
-                            Else
-                                Me.Close()
 
                             End If
                         End If
@@ -113,7 +108,6 @@ Public Class frmMain
         End Try
         If prompt.Length > 0 Then
             MsgBox("Error: " & prompt, MsgBoxStyle.Exclamation, "ADX Startup Issue")
-            Me.Close()
         End If
 
         'following loads add/edit address box on non connected mode or add new address and if so needed.

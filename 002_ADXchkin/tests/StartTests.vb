@@ -120,23 +120,45 @@ Public Class StartTests
     <Fact>
     Public Sub WithNoNewerBuildTheAddressBookOpens()
         StartUpdateServer(Build("ADX", "1.05", 11, "old.bin"))
-        Start("ADXchkin.exe", bookArg & "/v 1.07/b ADX/chkin someone@example.com")
+        Dim adx As Process = Start("ADXchkin.exe", bookArg & "/v 1.07/b ADX/chkin someone@example.com")
         Assert.True(BookOpened())
         Assert.False(Directory.Exists(Path.Combine(book, "downloads")))
+        BookStaysOpenUntilExit(adx)
     End Sub
 
     ''' <summary>With no service to ask, the error is shown; once it is answered the book opens.</summary>
     <Fact>
     Public Sub UnreachableServiceShowsTheStartupIssue()
-        Start("ADXchkin.exe", bookArg & "/v 1.07/b ADX/chkin someone@example.com")
-        Dim window As String = ""
-        Assert.True(WaitFor(Function()
-                                window = XDoTool("search --name ""ADX Startup Issue""")
-                                Return window <> ""
-                            End Function))
+        Dim adx As Process = Start("ADXchkin.exe", bookArg & "/v 1.07/b ADX/chkin someone@example.com")
+        Dim window As String = WindowNamed("ADX Startup Issue")
         XDoTool("windowfocus --sync " & window & " key --window " & window & " Return")
         Assert.True(BookOpened())
+        BookStaysOpenUntilExit(adx)
     End Sub
+
+    ''' <summary>
+    ''' The book's window is still shown, and the program still runs, some seconds after the window
+    ''' appeared; the book's Exit button then ends the program.
+    ''' </summary>
+    Private Sub BookStaysOpenUntilExit(ByVal adx As Process)
+        Dim window As String = WindowNamed("Address Book$")
+        Thread.Sleep(3000)
+        Assert.Equal(window, XDoTool("search --onlyvisible --name ""Address Book$"""))
+        Assert.False(adx.HasExited)
+        ' The middle of Exit (cmdCancel), at its place in the book's window.
+        XDoTool("mousemove --window " & window & " 815 380 click 1")
+        Assert.True(adx.WaitForExit(10000))
+    End Sub
+
+    ''' <summary>Waits for a shown window whose name fits the pattern and gives its id.</summary>
+    Private Function WindowNamed(ByVal pattern As String) As String
+        Dim window As String = ""
+        Assert.True(WaitFor(Function()
+                                window = XDoTool("search --onlyvisible --name """ & pattern & """")
+                                Return window <> ""
+                            End Function))
+        Return window
+    End Function
 
     Private Shared Function XDoTool(ByVal args As String) As String
         Dim p As Process = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
