@@ -186,7 +186,7 @@ Public Class frmMain
             If bid = 0 Then
                 filename = "ADXchkin.exe"
             End If
-            Write2File(filename, filePath, byteBuffer)
+            If Write2File(filename, filePath, byteBuffer) = "" Then lmsg = "Error: Download Task Failed"
             cr.id = 1
             cr.text = filename
         Else
@@ -234,7 +234,7 @@ Public Class frmMain
             Dim size As Long = abytBuffer.Length
             hFile.Write(abytBuffer, 0, size)
         Catch ex As Exception
-            retVal = ""
+            Return ""
         Finally
             If hFile IsNot Nothing Then hFile.Close()
         End Try
