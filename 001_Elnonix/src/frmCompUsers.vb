@@ -195,7 +195,8 @@ Public Class frmCompUsers
         Dim groupDataView As DataView = New DataView(abds.Tables(0))
         groupDataView.Sort = userSortItem
         If Not searchArg = "  " Then
-            Dim safeArg As String = Replace(searchArg, "'", "''")
+            ' The LIKE wildcards [ ] * % are bracketed so they match as typed.
+            Dim safeArg As String = Regex.Replace(Replace(searchArg, "'", "''"), "[\[\]*%]", "[$0]")
             groupDataView.RowFilter = "(fname like '%" + safeArg + "%' or lname like '%" + safeArg + "%' or ename like '%" + safeArg + "%') and (company = '' or company is null)"
         End If
 

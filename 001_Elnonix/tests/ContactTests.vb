@@ -156,6 +156,9 @@ Public Class ContactTests
         book.tbFind.Text = "x.com"
         book.cmdFind.PerformClick()
         Assert.Equal({"ann@x.com"}, Shown(book.fgUsers))
+        book.tbFind.Text = "*["
+        book.cmdFind.PerformClick()
+        Assert.Equal("0 of 2", book.lblContactCount.Text)
     End Sub
 
     <Fact>

@@ -118,7 +118,7 @@ Public Class GroupCompanyTests
     <Fact>
     Public Sub EditCompanyAssignsAndDropsContactsAndExports()
         book.tabAddType.SelectedTab = book.tpgCompany
-        Dim available, found As String() : available = Nothing : found = Nothing
+        Dim available, wild, found As String() : available = Nothing : wild = Nothing : found = Nothing
         Run(Sub() book.cmdEditCompany.PerformClick(), Expect(Of frmCompUsers)(
             Sub(c)
                 available = Shown(c.fgAvailContacts)
@@ -126,12 +126,16 @@ Public Class GroupCompanyTests
                 c.cmdAddContact.PerformClick()
                 c.lbSelected.SelectedItem = "Bob Jones"
                 c.cmdDropContact.PerformClick()
+                c.tbFind.Text = "*["
+                c.cmdFind.PerformClick()
+                wild = Shown(c.fgAvailContacts)
                 c.tbFind.Text = "jon"
                 c.cmdFind.PerformClick()
                 found = Shown(c.fgAvailContacts)
                 c.cmdOK.PerformClick()
             End Sub))
         Assert.Equal({"carl@z.com"}, available)
+        Assert.Empty(wild)
         Assert.Equal({"bob@y.com"}, found)
         Assert.Equal("Acme", SavedContact(folder, "carl@z.com")("company"))
         Assert.Equal("", SavedContact(folder, "bob@y.com")("company"))
