@@ -140,8 +140,8 @@ Public Class frmGrpUsers
         End If
 
         Dim cboxItem As String
-        SetupUserGrid()
         SetupSelectedList()
+        SetupUserGrid()
 
         cboxItem = CStr(cbCompany.SelectedItem)
         If cbCompany.SelectedItem IsNot Nothing AndAlso cboxItem.Length > 0 Then
@@ -165,10 +165,9 @@ Public Class frmGrpUsers
 
         Dim iRow As Integer = 0
         Dim iCount As Integer = dv.Count - 1
-        ' The For end value is fixed when the loop starts, so lowering iCount below does not
-        ' shorten it; the check on the next line stops the loop once edited rows have left the
-        ' view.
-        For iRow = 0 To iCount
+        ' Walks from the last row up, so a row that leaves the view after its edit does not shift
+        ' the rows still to be visited.
+        For iRow = iCount To 0 Step -1
             If iRow > iCount Then
                 Exit For
             End If
@@ -204,8 +203,7 @@ Public Class frmGrpUsers
                         statusFlag = True
                     End If
                 End If
-                ' Changing groups can take the row out of the LIKE filter, which shrinks the view
-                ' and shifts later rows down one index.
+                ' Changing groups can take the row out of the LIKE filter, which shrinks the view.
                 If statusFlag Then
                     'found a match, so reduce the total row count for the loop
                     iCount -= 1  'necessary because row was deleted from table
@@ -256,9 +254,10 @@ Public Class frmGrpUsers
 
             Next
         Else
-            ' NOT LIKE on a NULL groups value does not match, so contacts with no groups are let
-            ' in by the "is null" test.
-            dv.RowFilter = "company = '" & cname.Replace("'", "''") & "' and (groups NOT LIKE '%" & gName.Replace("'", "''") & "%' or groups is null)"
+            ' The groups are wrapped in "|" so only a whole entry matches: a member of DevOps is
+            ' not taken for a member of Ops. NOT LIKE on a NULL groups value does not match, so
+            ' contacts with no groups are let in by the "is null" test.
+            dv.RowFilter = "company = '" & cname.Replace("'", "''") & "' and (('|' + groups + '|') NOT LIKE '%|" & gName.Replace("'", "''") & "|%' or groups is null)"
         End If
 
         fgAvailContacts.DataSource = dv

@@ -185,9 +185,9 @@ Public Class GroupCompanyTests
             Contact("Ann", "Smith", "ann@x.com", "", "Ops|DevOps|Sales"),
             Contact("Bob", "Jones", "bob@y.com", "", "Sales|PreSales|Ops"),
             Contact("Cid", "Ray", "cid@r.com", "", "Ops|DevOps"),
-            Contact("Dee", "Wong", "dee@w.com", "", "DevOps|Sales")}, {"Sales", "PreSales", "Ops", "DevOps"})
+            Contact("Dee", "Wong", "dee@w.com", "Zed", "DevOps|Sales")}, {"Sales", "PreSales", "Ops", "DevOps"}, {"Zed"})
         Using other As frmMain = Open(nested)
-            Dim available As String() = Nothing
+            Dim available, afterDrop, atZed, found As String() : available = Nothing : afterDrop = Nothing : atZed = Nothing : found = Nothing
             SelectRows(other.fgUsers, "dee@w.com")
             Run(Sub() other.cmdEdit.PerformClick(),
                 Expect(Of frmUser)(Sub(u)
@@ -206,9 +206,18 @@ Public Class GroupCompanyTests
                 Sub(g)
                     g.lbSelected.SelectedItem = "Ann Smith"
                     g.cmdDropContact.PerformClick()
+                    afterDrop = Shown(g.fgAvailContacts)
+                    g.cbCompany.SelectedItem = "Zed"
+                    atZed = Shown(g.fgAvailContacts)
+                    g.tbFind.Text = "["
+                    g.cmdFind.PerformClick()
+                    found = Shown(g.fgAvailContacts)
                     g.cmdOK.PerformClick()
                 End Sub))
             Assert.Equal("DevOps|Sales", SavedContact(nested, "ann@x.com")("groups"))
+            Assert.Contains("ann@x.com", afterDrop)
+            Assert.Equal({"dee@w.com"}, atZed)
+            Assert.Empty(found)
 
             other.lbGroupList.SelectedItem = "Ops"
             Run(Sub() other.cmdEditGName.PerformClick(), NewName("Staff"))
