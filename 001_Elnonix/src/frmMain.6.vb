@@ -26,7 +26,7 @@ Partial Public Class frmMain
         If importPath.Length = 0 Then
             ofdImport.InitialDirectory = appPath
         Else
-            ofdImport.InitialDirectory = importPath
+            ofdImport.InitialDirectory = IO.Path.GetDirectoryName(importPath)
         End If
 
         ' The name is cleared first so that a cancelled dialog leaves it empty and no import runs.
@@ -40,7 +40,8 @@ Partial Public Class frmMain
 
         ' A nonzero length converts to True, so any chosen file proceeds.
         If fn.Length Then
-            ' The chosen file is kept in importPath and used as the starting location next time.
+            ' The chosen file is kept in importPath, and its folder is the starting location next
+            ' time.
             If Not fn = importPath Then
                 importPath = fn
             End If
@@ -82,8 +83,9 @@ Partial Public Class frmMain
 
                 ' The extension is compared on the lower-cased path, so ".CSV" is also accepted.
                 If sFile.EndsWith(".csv") Then
+                    Dim sFileIn As System.IO.StreamReader = Nothing
                     Try
-                        Dim sFileIn As New System.IO.StreamReader(importPath)
+                        sFileIn = New System.IO.StreamReader(importPath)
                         Dim sRowIn As String
                         sRowIn = ""
 
@@ -165,12 +167,13 @@ Partial Public Class frmMain
                                         sRowOK = True
 
                                         ' Only extra data fields are flagged here. A row with
-                                        ' fewer fields than the header fails when sData(i4) is
-                                        ' read, and the outer Catch then ends the whole import.
+                                        ' fewer fields than the header is filled out with empty
+                                        ' fields, which checkItem reads as missing.
                                         If iColCount < sData.Length Then
                                             sErr = "Columns in header row do not match data rows."
                                             sRowOK = False
                                         End If
+                                        If iColCount > sData.Length Then ReDim Preserve sData(iColCount - 1)
 
                                         row = tbl.NewRow
 
@@ -186,8 +189,9 @@ Partial Public Class frmMain
                                                 If sMail.IndexOf("@") > 0 And sMail.IndexOf(".") > 0 Then
                                                     row("email") = sMail
                                                 Else
+                                                    ' Only this row is rejected; the rows after it are
+                                                    ' still read.
                                                     sOK = False
-                                                    sErr = "Email column issue"
                                                 End If
                                             ElseIf UCase(sFields(i4)) = "COMPANY" Then
                                                 ' Company and group values never reject a row,
@@ -254,13 +258,13 @@ Partial Public Class frmMain
                                                     If Not row("groups") = "" And Not row("groups") = "NULL" Then
                                                         Dim grpArr() As String
                                                         grpArr = Nothing
-                                                        ' A separator only splits when it sits at index 2 or
-                                                        ' later, and ";" is tried before "|". For example,
-                                                        ' "Sales; Ops" becomes "Sales" and "Ops", but "a;b"
-                                                        ' stays one group named "a;b".
-                                                        If sGroups.IndexOf(";") > 1 Then
+                                                        ' A separator splits when a name stands before it,
+                                                        ' and ";" is tried before "|". For example,
+                                                        ' "Sales; Ops" becomes "Sales" and "Ops", and "a;b"
+                                                        ' becomes "a" and "b".
+                                                        If sGroups.IndexOf(";") > 0 Then
                                                             grpArr = sGroups.Split(";")
-                                                        ElseIf sGroups.IndexOf("|") > 1 Then
+                                                        ElseIf sGroups.IndexOf("|") > 0 Then
                                                             grpArr = sGroups.Split("|")
                                                         Else
                                                             ReDim grpArr(0)
@@ -319,9 +323,9 @@ Partial Public Class frmMain
                                                         Dim grpArr() As String
                                                         grpArr = Nothing
 
-                                                        If sGroups.IndexOf(";") > 1 Then
+                                                        If sGroups.IndexOf(";") > 0 Then
                                                             grpArr = sGroups.Split(";")
-                                                        ElseIf sGroups.IndexOf("|") > 1 Then
+                                                        ElseIf sGroups.IndexOf("|") > 0 Then
                                                             grpArr = sGroups.Split("|")
                                                         Else
                                                             ReDim grpArr(0)
@@ -407,6 +411,9 @@ Partial Public Class frmMain
                         Me.Cursor = Cursors.Default
                         MsgBox(ex.Message, MsgBoxStyle.Information, "Analyst Data Exchange Address Book Import Error")
                         Exit Sub
+                    Finally
+                        ' The file is released on every way out, the error above included.
+                        If Not sFileIn Is Nothing Then sFileIn.Close()
                     End Try
                 Else
                     Me.Cursor = Cursors.Default
