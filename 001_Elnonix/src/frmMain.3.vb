@@ -134,7 +134,8 @@ Partial Public Class frmMain
                     Dim j As Integer = 0
                     For j = 0 To gds.Tables(0).Rows.Count - 1
                         Dim ename As String
-                        ename = gds.Tables(0).Rows(j)("ename")
+                        ' A record with no email reads as "" and matches no contact.
+                        ename = gds.Tables(0).Rows(j)("ename").ToString()
 
                         ' Every book row with this email gets the group, not only the first.
                         For i = 0 To abds.Tables(0).Rows.Count - 1
@@ -160,6 +161,8 @@ Partial Public Class frmMain
                                         End If
                                     End If
                                 End If
+                                ' A record with no group name adds nothing.
+                                If newGroup.Length = 0 Then Continue For
                                 ' add the new group to the user record
                                 Dim groupString As String = ""
                                 If IsDBNull(abds.Tables(0).Rows(i)("groups")) Then
@@ -183,6 +186,7 @@ Partial Public Class frmMain
                                         abds.Tables(0).Rows(i)("groups") += "|" + newGroup
                                     End If
                                 End If
+                                abds.Tables(0).Rows(i)("grpcount") = CStr(abds.Tables(0).Rows(i)("groups")).Split("|").Length
                                 ' now see if the grouup should be added to the global group listing
                                 groupfound = False
                                 ' The global group list is reloaded from disk for every matching

@@ -43,7 +43,7 @@ Public Class ContactTests
             "<contact><fname>Carl</fname><lname>Black</lname><ename>carl@z.com</ename></contact>" &
             "<contact><fname>Dee</fname><ename>dee@z.com</ename></contact></contacts>")
         File.WriteAllText(Path.Combine(folder, "group.xml"),
-            "<groups><group><ename>carl@z.com</ename><gname>Team</gname></group><group><ename>ann@x.com</ename><gname>Team</gname></group></groups>")
+            "<groups><group><gname>Team</gname></group><group><ename>carl@z.com</ename><gname>Team</gname></group><group><ename>ann@x.com</ename><gname>Team</gname></group></groups>")
         book = Open(folder, Answer("OK"))
         Assert.Contains("were not imported", Messages.Single())
         Assert.Contains("dee@z.com", Messages.Single())
@@ -51,6 +51,7 @@ Public Class ContactTests
         Assert.Equal({"carl@z.com", "ann@x.com"}, Shown(book.fgUsers))
         Assert.Equal("Team", SavedContact(folder, "carl@z.com")("groups"))
         Assert.Equal("Team", SavedContact(folder, "ann@x.com")("groups"))
+        Assert.Equal({1, 1}, {SavedContact(folder, "carl@z.com")("grpcount"), SavedContact(folder, "ann@x.com")("grpcount")})
         Assert.Equal({"Team"}, Saved(folder, "groups").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("gname"))))
         Assert.Equal({"aborg.xml", "grporg.xml"}, {"aborg.xml", "grporg.xml", "addbook.xml", "group.xml"}.Where(Function(n) File.Exists(Path.Combine(folder, n))))
     End Sub
