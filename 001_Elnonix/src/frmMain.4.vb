@@ -566,7 +566,7 @@ Partial Public Class frmMain
             exportList = curCName & vbCrLf
         End If
         For icntr As Integer = 1 To fgCompanies.Rows.Count - 1
-            exportList += fgCompanies.Rows(icntr).Item("fname") & " " & fgCompanies.Rows(icntr).Item("lname") & "," &
+            exportList += csvField(fgCompanies.Rows(icntr).Item("fname") & " " & fgCompanies.Rows(icntr).Item("lname")) & "," &
                 fgCompanies.Rows(icntr).Item("ename") & vbCrLf
         Next
         getFile(exportList)
@@ -581,8 +581,8 @@ Partial Public Class frmMain
             exportList = curGName & vbCrLf
         End If
         For icntr As Integer = 1 To fgGroupUsers.Rows.Count - 1
-            exportList += fgGroupUsers.Rows(icntr).Item("fname") & " " & fgGroupUsers.Rows(icntr).Item("lname") & "," &
-                fgGroupUsers.Rows(icntr).Item("ename") & "," & fgGroupUsers.Rows(icntr).Item("company") & vbCrLf
+            exportList += csvField(fgGroupUsers.Rows(icntr).Item("fname") & " " & fgGroupUsers.Rows(icntr).Item("lname")) & "," &
+                fgGroupUsers.Rows(icntr).Item("ename") & "," & csvField(fgGroupUsers.Rows(icntr).Item("company")) & vbCrLf
         Next
         getFile(exportList)
     End Sub

@@ -29,7 +29,7 @@ Partial Public Class frmMain
             ' one group and yields a single line.
             If grpList.IndexOf("|") = -1 Then
                 'Adds one line for a contact in no more than one group
-                strUsers += dRowView("fname") & "," & dRowView("lname") & "," & dRowView("ename") & "," & dRowView("groups") & "," & dRowView("company") & "," & dRowView("comments") & vbCrLf
+                strUsers += csvField(dRowView("fname")) & "," & csvField(dRowView("lname")) & "," & csvField(dRowView("ename")) & "," & csvField(dRowView("groups")) & "," & csvField(dRowView("company")) & "," & csvField(dRowView("comments")) & vbCrLf
             Else
                 ' For example, groups "Sales|Staff" gives two lines for the same contact, one with
                 ' Sales and one with Staff.
@@ -37,7 +37,7 @@ Partial Public Class frmMain
                 Dim ixcnt As Integer
                 For ixcnt = 0 To aryGroups.Length - 1
                     'Adds one line for each group of the contact
-                    strUsers += dRowView("fname") & "," & dRowView("lname") & "," & dRowView("ename") & "," & aryGroups(ixcnt) & "," & dRowView("company") & "," & dRowView("comments") & vbCrLf
+                    strUsers += csvField(dRowView("fname")) & "," & csvField(dRowView("lname")) & "," & csvField(dRowView("ename")) & "," & csvField(aryGroups(ixcnt)) & "," & csvField(dRowView("company")) & "," & csvField(dRowView("comments")) & vbCrLf
                 Next
             End If
         Next
@@ -45,6 +45,16 @@ Partial Public Class frmMain
         Call getFile(strUsers)
 
     End Sub
+
+    ''' <summary>
+    ''' A value holding a comma is put in quotes so it stays one field; the import reads such a
+    ''' field back whole. DBNull gives "".
+    ''' </summary>
+    Private Function csvField(ByVal value As Object) As String
+        Dim text As String = value.ToString()
+        If text.IndexOf(",") > -1 Then text = ControlChars.Quote & text & ControlChars.Quote
+        Return text
+    End Function
 
     Private Sub tsmCompany_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmCompany.Click
         'frmSelCompany is a dialog that allows the user to select a company from the list
@@ -346,10 +356,10 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        ' exportPath holds the full chosen file name, and it is saved to row 0 of exportdir.xml;
+        ' exportPath holds the chosen file's folder, and it is saved to row 0 of exportdir.xml;
         ' that file must already hold at least one row.
-        If exportPath <> exportFile Then
-            exportPath = exportFile
+        If exportPath <> IO.Path.GetDirectoryName(exportFile) Then
+            exportPath = IO.Path.GetDirectoryName(exportFile)
             expds.ReadXml(appPath + "\exportdir.xml")
             expds.Tables(0).Rows(0)("dir") = exportPath
             expds.AcceptChanges()

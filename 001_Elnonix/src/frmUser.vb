@@ -318,11 +318,11 @@ Public Class frmUser
             Exit Sub
         End If
 
-        If exportPath <> strFilename Then
+        If exportPath <> IO.Path.GetDirectoryName(strFilename) Then
 
-            ' The chosen file name is written to the "dir" column of row 0 in exportdir.xml, which
-            ' must already hold a table with at least one row.
-            exportPath = strFilename
+            ' The chosen file's folder is written to the "dir" column of row 0 in exportdir.xml,
+            ' which must already hold a table with at least one row.
+            exportPath = IO.Path.GetDirectoryName(strFilename)
 
             expds.ReadXml(appPath & "\exportdir.xml")
             expds.Tables(0).Rows(0).Item("dir") = exportPath

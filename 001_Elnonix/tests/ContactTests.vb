@@ -213,12 +213,12 @@ Public Class ContactTests
 
     <Fact>
     Public Sub ExportWritesOneLinePerGroupAndKeepsThePath()
-        Dim folder As String = NewBook(two)
+        Dim folder As String = NewBook({Contact("Ann", "Smith", "ann@x.com", "Acme, Inc", "A"), two(1)})
         book = Open(folder)
         Dim csv As String = Path.Combine(folder, "out.csv")
         Run(Sub() book.cmdExportAll.PerformClick(), ChooseFile(csv))
-        Assert.Equal({"First Name, Last Name, Email, Group, Company, Comments", "Bob,Jones,bob@y.com,A,,", "Bob,Jones,bob@y.com,B,,", "Ann,Smith,ann@x.com,A,Acme,"}, File.ReadAllLines(csv))
-        Assert.Contains(csv, File.ReadAllText(Path.Combine(folder, "exportdir.xml")))
+        Assert.Equal({"First Name, Last Name, Email, Group, Company, Comments", "Bob,Jones,bob@y.com,A,,", "Bob,Jones,bob@y.com,B,,", "Ann,Smith,ann@x.com,A,""Acme, Inc"","}, File.ReadAllLines(csv))
+        Assert.Contains("<dir>" & folder & "</dir>", File.ReadAllText(Path.Combine(folder, "exportdir.xml")))
     End Sub
 
     <Fact>
