@@ -452,7 +452,7 @@ Partial Public Class frmMain
                     cbCompanyRefresh(cbCompany.Text)
                 End If
                 fgUsers.TopRow = lastUserRow
-                selectUser(selectedUserEmail)
+                selectUser(fuser.email)
             End If
         End If
     End Sub
@@ -486,7 +486,7 @@ Partial Public Class frmMain
         Dim newDataSet As Data.DataSet = abds.Copy
         Dim ACount As Integer = abds.Tables(0).Rows.Count
         Dim dView As New DataView(newDataSet.Tables(0))
-        dView.Sort = userSortItem
+        dView.Sort = userSortItem & If(userSortOrder = "Ascending", "", " desc")
         ' " No Filter", with its leading space, is the combo entry that shows every contact.
         If gText <> " No Filter" Then
 
@@ -540,7 +540,7 @@ Partial Public Class frmMain
         End If
         Dim ACount As Integer = abds.Tables(0).Rows.Count
         Dim dView As New DataView(abds.Tables(0))
-        dView.Sort = userSortItem
+        dView.Sort = userSortItem & If(userSortOrder = "Ascending", "", " desc")
         If cText <> " No Filter" Then
             ' The company must match exactly; quotes are doubled so the name is valid inside the
             ' filter expression.

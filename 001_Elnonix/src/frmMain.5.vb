@@ -76,19 +76,17 @@ Partial Public Class frmMain
             Dim ixcnt As Integer = 0
 
             ' The view is sorted on this column, so each company edit can reorder rows and move
-            ' the selection; the selected indices are captured before any row is changed.
+            ' the selection; the selected contacts' rows are captured before any row is changed.
             If userSortItem = "company" Then
-                'when sort by company is used, the selected rows are remembered first
-                Dim sSelected As String = ","
-                For ixcnt = 0 To fgUsers.Rows.Count - 1
+                'when sort by company is used, the selected contacts are remembered first
+                Dim sSelected As New List(Of DataRow)
+                For ixcnt = 1 To fgUsers.Rows.Count - 1
                     If fgUsers.Rows(ixcnt).Selected Then
-                        sSelected += ixcnt.ToString + ","
+                        sSelected.Add(CType(fgUsers.DataSource, DataView)(ixcnt - 1).Row)
                     End If
                 Next
-                For ixcnt = 0 To fgUsers.Rows.Count - 1
-                    If fgUsers.Rows(ixcnt).Selected Or (sSelected.IndexOf("," & ixcnt & ",") > -1) Then
-                        fgUsers.Rows(ixcnt)("company") = strCoName
-                    End If
+                For Each selRow As DataRow In sSelected
+                    selRow("company") = strCoName
                 Next
             Else
                 ' Row 0 is the grid's header row and is never updated here.

@@ -14,9 +14,10 @@ Public Class frmTextInput
     ''' </summary>
     Private Sub frmTextInput_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblMsg.Text = msg
-        ' A non-empty starting value raises TextChanged here, which sets dirtyFlag before the user
-        ' types.
+        ' A non-empty starting value raises TextChanged here, so dirtyFlag is cleared again
+        ' before the user types.
         tbTextInput.Text = retVal
+        dirtyFlag = False
         tbTextInput.Focus()
     End Sub
 

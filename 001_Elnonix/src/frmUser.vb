@@ -137,7 +137,7 @@ Public Class frmUser
 
     Friend WriteOnly Property addMode() As Boolean
         Set(ByVal Value As Boolean)
-            addAddressee = True
+            addAddressee = Value
         End Set
     End Property
 

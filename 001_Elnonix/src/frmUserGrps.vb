@@ -29,8 +29,7 @@ Public Class frmUserGrps
             Dim fi As New IO.FileInfo(appPath & "\" & gpsFile)
             If fi.Exists = True Then groupsds.ReadXml(appPath & "\" & gpsFile)
             If groupsds.Tables.Count > 0 Then
-                ' gTotalCount stays 0 when there is no data, which skips the fill loop below and
-                ' the duplicate check.
+                ' gTotalCount stays 0 when there is no data, which skips the fill loop below.
                 If groupsds.Tables(0).Rows.Count > 0 Then gTotalCount = groupsds.Tables(0).Rows.Count
             End If
         Catch ex As Exception
@@ -116,7 +115,7 @@ Public Class frmUserGrps
         If checkTxt.Length = 0 Then Exit Sub
         Dim i As Integer
         Dim nr As DataRow
-        If gTotalCount > 0 Then
+        If groupsds.Tables(0).Rows.Count > 0 Then
             For i = 0 To groupsds.Tables(0).Rows.Count - 1
                 If checkTxt = groupsds.Tables(0).Rows(i).Item("gname") Then
                     MsgBox("That group name already exists.", MsgBoxStyle.Information, "Analyst Data Exchange Address Book")
@@ -131,6 +130,7 @@ Public Class frmUserGrps
         groupsds.AcceptChanges()
         newFlag = True
         lbSelected.Items.Add(checkTxt)
+        lblSGroups.Text = "Selected: " & lbSelected.Items.Count
     End Sub
 
     Private Sub cmdAddGrp_Click(sender As Object, e As EventArgs) Handles cmdAddGrp.Click
