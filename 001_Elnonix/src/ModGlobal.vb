@@ -36,6 +36,13 @@ Module ModGlobal
         Return outstr
     End Function
     ''' <summary>
+    ''' Makes search text safe inside a RowFilter LIKE '%...%': quotes are doubled, e.g. O'Neil
+    ''' becomes O''Neil, and the LIKE wildcards [ ] * % are bracketed so they match as typed.
+    ''' </summary>
+    Public Function likeText(ByVal text As String) As String
+        Return Regex.Replace(text.Replace("'", "''"), "[\[\]*%]", "[$0]")
+    End Function
+    ''' <summary>
     ''' Empty input sets ok to False and returns "NULL". Otherwise "|" is turned back into ",",
     ''' which undoes chkImportFile's marker, and quotes are dropped. For example, Smith| Jr becomes
     ''' Smith, Jr.

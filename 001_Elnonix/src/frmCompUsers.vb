@@ -195,8 +195,7 @@ Public Class frmCompUsers
         Dim groupDataView As DataView = New DataView(abds.Tables(0))
         groupDataView.Sort = userSortItem
         If Not searchArg = "  " Then
-            ' The LIKE wildcards [ ] * % are bracketed so they match as typed.
-            Dim safeArg As String = Regex.Replace(Replace(searchArg, "'", "''"), "[\[\]*%]", "[$0]")
+            Dim safeArg As String = likeText(searchArg)
             groupDataView.RowFilter = "(fname like '%" + safeArg + "%' or lname like '%" + safeArg + "%' or ename like '%" + safeArg + "%') and (company = '' or company is null)"
         End If
 

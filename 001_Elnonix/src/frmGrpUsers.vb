@@ -464,10 +464,9 @@ Public Class frmGrpUsers
         Next
 
         If sText <> "  " Then
-            ' Quotes are doubled for the filter syntax, e.g. O'Neil becomes 'O''Neil', and the
-            ' LIKE wildcards [ ] * % are bracketed so they match as typed. An empty search gives
-            ' LIKE '%%', which matches any non-null value.
-            Dim sFilter As String = Regex.Replace(sText.Replace("'", "''"), "[\[\]*%]", "[$0]")
+            ' Quotes are doubled for the filter syntax, e.g. O'Neil becomes 'O''Neil'. An empty
+            ' search gives LIKE '%%', which matches any non-null value.
+            Dim sFilter As String = likeText(sText)
             dv.RowFilter = "(fname like '%" & sFilter & "%' or lname like '%" & sFilter & "%' or ename like '%" & sFilter & "%')"
         End If
 

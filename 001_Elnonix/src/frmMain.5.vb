@@ -309,8 +309,8 @@ Partial Public Class frmMain
         dvSource.Sort = userSortItem
         If findName <> "" Then
             ' Single quotes are doubled so the search text stays inside the RowFilter string
-            ' literal, and the LIKE wildcards [ ] * % are bracketed so they match as typed.
-            Dim filterName As String = Regex.Replace(findName.Replace("'", "''"), "[\[\]*%]", "[$0]")
+            ' literal.
+            Dim filterName As String = likeText(findName)
             dvSource.RowFilter = "fname like '%" + filterName + "%' or lname like '%" + filterName + "%' or ename like '%" + filterName + "%'"
         End If
 
