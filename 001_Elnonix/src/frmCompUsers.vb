@@ -126,43 +126,42 @@ Public Class frmCompUsers
     Private Sub SetGroupUserGrid()
 
         fgAvailContacts.AllowSorting = AllowSortingEnum.SingleColumn
-        fgAvailContacts.Cols(0).Visible = False
-        fgAvailContacts.Cols(1).Width = 80
-        fgAvailContacts.Cols(2).Width = 100
-        fgAvailContacts.Cols(3).Width = 200
-        'bank name is column 4 and is hidden
-        fgAvailContacts.Cols(4).Visible = False
-        fgAvailContacts.Cols(5).Width = 140
+        fgAvailContacts.Cols(ABCOLS.Ignore).Visible = False
+        fgAvailContacts.Cols(ABCOLS.FName).Width = 80
+        fgAvailContacts.Cols(ABCOLS.LName).Width = 100
+        fgAvailContacts.Cols(ABCOLS.Email).Width = 200
+        fgAvailContacts.Cols(ABCOLS.Phone).Visible = False
+        fgAvailContacts.Cols(ABCOLS.Company).Width = 140
 
-        fgAvailContacts.Cols(6).Visible = False
+        fgAvailContacts.Cols(ABCOLS.Comments).Visible = False
 
-        fgAvailContacts(0, 1) = "First Name"
-        fgAvailContacts(0, 2) = "Last Name"
-        fgAvailContacts(0, 3) = "Email Address"
-        fgAvailContacts(0, 5) = "Company"
+        fgAvailContacts(0, ABCOLS.FName) = "First Name"
+        fgAvailContacts(0, ABCOLS.LName) = "Last Name"
+        fgAvailContacts(0, ABCOLS.Email) = "Email Address"
+        fgAvailContacts(0, ABCOLS.Company) = "Company"
 
 
         Dim rcount As Integer = fgAvailContacts.Rows.Count - 1
-        ' Column 8 is opened only long enough to write the counts, then editing is turned off at
-        ' 372.
-        fgAvailContacts.Cols(8).AllowEditing = True
+        ' GrpCount is opened only long enough to write the counts, then editing is turned off
+        ' below.
+        fgAvailContacts.Cols(ABCOLS.GrpCount).AllowEditing = True
         Dim i As Integer
         For i = 1 To rcount
             Dim certs As String = ""
-            If Not IsDBNull(fgAvailContacts.Rows(i)(7)) Then certs = fgAvailContacts.Rows(i)(7)
+            If Not IsDBNull(fgAvailContacts.Rows(i)(ABCOLS.Groups)) Then certs = fgAvailContacts.Rows(i)(ABCOLS.Groups)
             Dim certcount As Integer = 0
             If certs.Length > 0 Then
                 ' One count per pipe-separated entry, e.g. "A|B|C" gives 3. The length check keeps
                 ' an empty string at 0.
                 certcount = certs.Split("|").Count
             End If
-            fgAvailContacts(i, 8) = certcount
+            fgAvailContacts(i, ABCOLS.GrpCount) = certcount
         Next i
         ' Row 0 is the header and the loop ends with i at rcount + 1, so i - 1 is the data row
         ' count, 0 when the grid is empty.
         lblCompanyContactCount.Text = CStr(i - 1) + " Contacts"
-        fgAvailContacts.Cols(7).Visible = False ' Hide list of cert types
-        fgAvailContacts.Cols(8).Visible = False
+        fgAvailContacts.Cols(ABCOLS.Groups).Visible = False ' Hide list of cert types
+        fgAvailContacts.Cols(ABCOLS.GrpCount).Visible = False
         fgAvailContacts.AllowEditing = False
         fgAvailContacts.Refresh()
     End Sub

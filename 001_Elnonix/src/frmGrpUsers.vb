@@ -327,23 +327,23 @@ Public Class frmGrpUsers
 
         ' Column indices follow the column order of abds.Tables(0); a new or reordered column
         ' shifts these settings.
-        fgAvailContacts.Cols(0).Visible = False
-        fgAvailContacts.Cols(1).Width = 80
-        fgAvailContacts.Cols(2).Width = 100
-        fgAvailContacts.Cols(3).Width = 200
-        fgAvailContacts.Cols(4).Visible = False
-        fgAvailContacts.Cols(5).Width = 140
-        fgAvailContacts.Cols(6).Visible = False
-        fgAvailContacts(0, 1) = "First Name"
-        fgAvailContacts(0, 2) = "Last Name"
-        fgAvailContacts(0, 3) = "Email Address"
-        fgAvailContacts(0, 5) = "Company"
+        fgAvailContacts.Cols(ABCOLS.Ignore).Visible = False
+        fgAvailContacts.Cols(ABCOLS.FName).Width = 80
+        fgAvailContacts.Cols(ABCOLS.LName).Width = 100
+        fgAvailContacts.Cols(ABCOLS.Email).Width = 200
+        fgAvailContacts.Cols(ABCOLS.Phone).Visible = False
+        fgAvailContacts.Cols(ABCOLS.Company).Width = 140
+        fgAvailContacts.Cols(ABCOLS.Comments).Visible = False
+        fgAvailContacts(0, ABCOLS.FName) = "First Name"
+        fgAvailContacts(0, ABCOLS.LName) = "Last Name"
+        fgAvailContacts(0, ABCOLS.Email) = "Email Address"
+        fgAvailContacts(0, ABCOLS.Company) = "Company"
         Dim iCount As Integer
         lblContactCount.Text = CStr(iCount - 1) & " Contacts"
 
         'Hiding these columns in preparation for AddressGrid build
-        fgAvailContacts.Cols(7).Visible = False
-        fgAvailContacts.Cols(8).Visible = False
+        fgAvailContacts.Cols(ABCOLS.Groups).Visible = False
+        fgAvailContacts.Cols(ABCOLS.GrpCount).Visible = False
 
         fgAvailContacts.AllowEditing = False
         fgAvailContacts.Refresh()

@@ -393,7 +393,7 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Selects every grid row whose fourth column equals the email exactly; the last match becomes
+    ''' Selects every grid row whose email column equals the email exactly; the last match becomes
     ''' the current row.
     ''' </summary>
     Private Sub selectUser(ByVal email As String)
@@ -403,7 +403,7 @@ Partial Public Class frmMain
         Dim ixcnt As Integer = 0
         ' Starts at 1 to skip the header row.
         For ixcnt = 1 To fgUsers.Rows.Count - 1
-            If fgUsers.Rows(ixcnt)(3) = email Then
+            If fgUsers.Rows(ixcnt)(ABCOLS.Email) = email Then
                 fgUsers.Rows(ixcnt).Selected = True
                 fgUsers.Row = fgUsers.Rows(ixcnt).Index
             Else

@@ -297,26 +297,26 @@ Partial Public Class frmMain
 
     Private Sub setUserGrid()
         fgUsers.AllowSorting = AllowSortingEnum.Default
-        fgUsers.Cols(0).Visible = False
-        fgUsers.Cols(1).Width = 80
-        fgUsers.Cols(2).Width = 100
-        fgUsers.Cols(3).Width = 200
-        fgUsers.Cols(4).Visible = False
-        fgUsers.Cols(5).Width = 140
-        fgUsers.Cols(6).Visible = False
-        fgUsers.Cols(8).Width = 70
-        fgUsers(0, 1) = "First Name"
-        fgUsers(0, 2) = "Last Name"
-        fgUsers(0, 3) = "Email Address"
-        fgUsers(0, 5) = "Company"
-        fgUsers(0, 8) = "Group Count"
-        fgUsers.Cols(8).AllowEditing = True
+        fgUsers.Cols(ABCOLS.Ignore).Visible = False
+        fgUsers.Cols(ABCOLS.FName).Width = 80
+        fgUsers.Cols(ABCOLS.LName).Width = 100
+        fgUsers.Cols(ABCOLS.Email).Width = 200
+        fgUsers.Cols(ABCOLS.Phone).Visible = False
+        fgUsers.Cols(ABCOLS.Company).Width = 140
+        fgUsers.Cols(ABCOLS.Comments).Visible = False
+        fgUsers.Cols(ABCOLS.GrpCount).Width = 70
+        fgUsers(0, ABCOLS.FName) = "First Name"
+        fgUsers(0, ABCOLS.LName) = "Last Name"
+        fgUsers(0, ABCOLS.Email) = "Email Address"
+        fgUsers(0, ABCOLS.Company) = "Company"
+        fgUsers(0, ABCOLS.GrpCount) = "Group Count"
+        fgUsers.Cols(ABCOLS.GrpCount).AllowEditing = True
         Dim i As Integer
         ' Row 0 is the header row, which holds the captions set above, so data starts at row 1.
         For i = 1 To fgUsers.Rows.Count - 1
             Dim groups As String = ""
-            If Not IsDBNull(fgUsers.Rows(i)(7)) Then
-                groups = CStr(fgUsers.Rows(i)(7))
+            If Not IsDBNull(fgUsers.Rows(i)(ABCOLS.Groups)) Then
+                groups = CStr(fgUsers.Rows(i)(ABCOLS.Groups))
             End If
             Dim groupCount As Integer = 0
             If groups.Length > 0 Then
@@ -324,12 +324,12 @@ Partial Public Class frmMain
                 ' would return one element. For "A|B|C" the count is 3.
                 groupCount = groups.Split("|"c).Count()
             End If
-            fgUsers(i, 8) = groupCount
+            fgUsers(i, ABCOLS.GrpCount) = groupCount
         Next
-        ' Column 7 holds the raw group string. It is hidden only after the counts have been read
-        ' from it.
-        fgUsers.Cols(7).Visible = False
-        ' The whole grid is read-only even though column 8 was opened for editing above.
+        ' The Groups column holds the raw group string. It is hidden only after the counts have
+        ' been read from it.
+        fgUsers.Cols(ABCOLS.Groups).Visible = False
+        ' The whole grid is read-only even though GrpCount was opened for editing above.
         fgUsers.AllowEditing = False
         fgUsers.Refresh()
     End Sub
