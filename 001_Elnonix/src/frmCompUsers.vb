@@ -77,27 +77,27 @@ Public Class frmCompUsers
     Private Function dropThisUser(ByVal uname As String) As Boolean
         dropThisUser = False
 
-        Dim groupDataView As DataView = New DataView(abds.Tables(0))
+        Dim contactView As DataView = New DataView(abds.Tables(0))
         ' Single quotes are doubled so the name stays one RowFilter literal, e.g. O'Neil becomes
         ' 'O''Neil'.
-        groupDataView.RowFilter = "company = '" + Replace(cName, "'", "''") + "'"
-        groupDataView.Sort = userSortItem
+        contactView.RowFilter = "company = '" + Replace(cName, "'", "''") + "'"
+        contactView.Sort = userSortItem
         Dim i As Integer = 0
-        Dim maxData As Integer = groupDataView.Count - 1
+        Dim maxData As Integer = contactView.Count - 1
         For i = 0 To maxData
             If i <= maxData Then
-                ' Built the same way as the list entries at 389, so every contact with the same
+                ' Built the same way as the SetupSelectedList entries, so every contact with the same
                 ' full name in this company matches.
-                Dim confirmName As String = groupDataView(i)("fname") & " " & groupDataView(i)("lname")
+                Dim confirmName As String = contactView(i)("fname") & " " & contactView(i)("lname")
                 If uname = confirmName Then
-                    If (CStr(groupDataView(i)("company"))) = cName Then
-                        groupDataView(i)("company") = ""
+                    If (CStr(contactView(i)("company"))) = cName Then
+                        contactView(i)("company") = ""
                         dropThisUser = True
                     End If
 
                     ' Clearing company drops the row out of the filtered view, so the view
                     ' shrinks. The For limit is fixed when the loop starts, so maxData is lowered
-                    ' and checked at 307 to keep the index inside the view.
+                    ' and checked above to keep the index inside the view.
                     If dropThisUser Then maxData -= 1
                 End If
             End If
@@ -110,15 +110,15 @@ Public Class frmCompUsers
         Dim dsCount = abds.Tables(0).Rows.Count
         lblCName.Text = cName
 
-        Dim groupDataView As DataView = New DataView(abds.Tables(0))
+        Dim contactView As DataView = New DataView(abds.Tables(0))
 
-        groupDataView.Sort = userSortItem
+        contactView.Sort = userSortItem
 
-        fgAvailContacts.DataSource = groupDataView
+        fgAvailContacts.DataSource = contactView
 
         ' Both empty and null company count as unassigned, so the grid lists only contacts not yet
         ' in any company.
-        groupDataView.RowFilter = "company = '' or company is null"
+        contactView.RowFilter = "company = '' or company is null"
 
         SetGroupUserGrid()
     End Sub
@@ -147,20 +147,20 @@ Public Class frmCompUsers
         fgAvailContacts.Cols(ABCOLS.GrpCount).AllowEditing = True
         Dim i As Integer
         For i = 1 To rcount
-            Dim certs As String = ""
-            If Not IsDBNull(fgAvailContacts.Rows(i)(ABCOLS.Groups)) Then certs = fgAvailContacts.Rows(i)(ABCOLS.Groups)
-            Dim certcount As Integer = 0
-            If certs.Length > 0 Then
+            Dim groups As String = ""
+            If Not IsDBNull(fgAvailContacts.Rows(i)(ABCOLS.Groups)) Then groups = fgAvailContacts.Rows(i)(ABCOLS.Groups)
+            Dim groupCount As Integer = 0
+            If groups.Length > 0 Then
                 ' One count per pipe-separated entry, e.g. "A|B|C" gives 3. The length check keeps
                 ' an empty string at 0.
-                certcount = certs.Split("|").Count
+                groupCount = groups.Split("|").Count
             End If
-            fgAvailContacts(i, ABCOLS.GrpCount) = certcount
+            fgAvailContacts(i, ABCOLS.GrpCount) = groupCount
         Next i
         ' Row 0 is the header and the loop ends with i at rcount + 1, so i - 1 is the data row
         ' count, 0 when the grid is empty.
         lblCompanyContactCount.Text = CStr(i - 1) + " Contacts"
-        fgAvailContacts.Cols(ABCOLS.Groups).Visible = False ' Hide list of cert types
+        fgAvailContacts.Cols(ABCOLS.Groups).Visible = False ' Hide the list of groups
         fgAvailContacts.Cols(ABCOLS.GrpCount).Visible = False
         fgAvailContacts.AllowEditing = False
         fgAvailContacts.Refresh()
@@ -168,19 +168,19 @@ Public Class frmCompUsers
 
 
     Private Sub SetupSelectedList()
-        Dim groupDataView As DataView = New DataView(abds.Tables(0))
+        Dim contactView As DataView = New DataView(abds.Tables(0))
         ' lblCName has a fixed 197-pixel width, so names over 15 characters get a smaller font.
         If cName.Length > 15 Then
             lblCName.Font = New Font("Microsoft Sans Serif", 10)
             lblAvail.Font = New Font("Microsoft Sans Serif", 10)
         End If
-        groupDataView.RowFilter = "company = '" + Replace(cName, "'", "''") + "'"
-        groupDataView.Sort = userSortItem
+        contactView.RowFilter = "company = '" + Replace(cName, "'", "''") + "'"
+        contactView.Sort = userSortItem
         lbSelected.Items.Clear()
         Dim i As Integer = 0
         Dim uname As String = ""
-        For i = 0 To groupDataView.Count - 1
-            uname = groupDataView(i)("fname") & " " & groupDataView(i)("lname")
+        For i = 0 To contactView.Count - 1
+            uname = contactView(i)("fname") & " " & contactView(i)("lname")
             lbSelected.Items.Add(uname)
         Next
         lblSelContacts.Text = "Selected Contacts: " & lbSelected.Items.Count
@@ -191,14 +191,14 @@ Public Class frmCompUsers
         Dim searchArg As String = Trim(tbFind.Text)
 
         Dim count0 As Integer = abds.Tables(0).Rows.Count
-        Dim groupDataView As DataView = New DataView(abds.Tables(0))
-        groupDataView.Sort = userSortItem
+        Dim contactView As DataView = New DataView(abds.Tables(0))
+        contactView.Sort = userSortItem
         If Not searchArg = "  " Then
             Dim safeArg As String = likeText(searchArg)
-            groupDataView.RowFilter = "(fname like '%" + safeArg + "%' or lname like '%" + safeArg + "%' or ename like '%" + safeArg + "%') and (company = '' or company is null)"
+            contactView.RowFilter = "(fname like '%" + safeArg + "%' or lname like '%" + safeArg + "%' or ename like '%" + safeArg + "%') and (company = '' or company is null)"
         End If
 
-        fgAvailContacts.DataSource = groupDataView
+        fgAvailContacts.DataSource = contactView
         SetGroupUserGrid()
 
         ' Rows.Count includes the header row.

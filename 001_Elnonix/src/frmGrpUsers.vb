@@ -61,7 +61,7 @@ Public Class frmGrpUsers
         ' the rebuild.
         cboxItem = CStr(cbCompany.SelectedItem)
         If cbCompany.SelectedItem IsNot Nothing AndAlso cboxItem.Length > 0 Then
-            RefeshCompanyFilter()
+            RefreshCompanyFilter()
         End If
 
         If tName.Length > 0 Then
@@ -145,7 +145,7 @@ Public Class frmGrpUsers
 
         cboxItem = CStr(cbCompany.SelectedItem)
         If cbCompany.SelectedItem IsNot Nothing AndAlso cboxItem.Length > 0 Then
-            RefeshCompanyFilter()
+            RefreshCompanyFilter()
         End If
 
         If tName.Length > 0 Then
@@ -214,10 +214,10 @@ Public Class frmGrpUsers
     End Function
 
     Private Sub cbCompany_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbCompany.SelectedIndexChanged
-        RefeshCompanyFilter()
+        RefreshCompanyFilter()
     End Sub
 
-    Private Sub RefeshCompanyFilter()
+    Private Sub RefreshCompanyFilter()
         Dim uCount As Integer = abds.Tables(0).Rows.Count  'Grab prefilter number of total users
         Dim cname As String = ""
         cname = CStr(cbCompany.SelectedItem)
@@ -402,7 +402,7 @@ Public Class frmGrpUsers
     Private Sub refreshCompanyList()
         'function to refresh the company list in the box
         cbCompany.Items.Clear()
-        ' This blank entry is what RefeshCompanyFilter treats as no company filter.
+        ' This blank entry is what RefreshCompanyFilter treats as no company filter.
         cbCompany.Items.Add("  ")
 
         'Open or reopen the company file
