@@ -18,8 +18,7 @@ Module ModGlobal
     ''' becomes Smith  Bo with a trailing space.
     ''' </summary>
     Public Function checkName(ByVal inputstr As String) As String
-        Dim outstr As String = ""
-        outstr = inputstr
+        Dim outstr As String = inputstr
         If outstr.IndexOf("|") > -1 Then
             outstr = outstr.Replace("|", " ")
         End If
@@ -240,7 +239,6 @@ Module ModGlobal
                 End If
             End If
         Catch ex As Exception
-            Dim errmsg As String = "Error: " + ex.Message
         End Try
         Return line
     End Function

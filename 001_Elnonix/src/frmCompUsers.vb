@@ -107,7 +107,6 @@ Public Class frmCompUsers
 
 
     Private Sub SetupUserGrid()
-        Dim dsCount = abds.Tables(0).Rows.Count
         lblCName.Text = cName
 
         Dim contactView As DataView = New DataView(abds.Tables(0))

@@ -168,9 +168,6 @@ Public Class frmGrpUsers
         ' Walks from the last row up, so a row that leaves the view after its edit does not shift
         ' the rows still to be visited.
         For iRow = iCount To 0 Step -1
-            If iRow > iCount Then
-                Exit For
-            End If
             ' Contacts are matched by "fname lname", the text shown in the selected list, so every
             ' contact with that full name is changed.
             Dim fullName As String = dv(iRow)("fname") & " " & dv(iRow)("lname")
@@ -202,11 +199,6 @@ Public Class frmGrpUsers
                         dv(iRow)("groups") = Groups
                         statusFlag = True
                     End If
-                End If
-                ' Changing groups can take the row out of the LIKE filter, which shrinks the view.
-                If statusFlag Then
-                    'found a match, so reduce the total row count for the loop
-                    iCount -= 1  'necessary because row was deleted from table
                 End If
             End If
         Next
@@ -338,9 +330,6 @@ Public Class frmGrpUsers
         fgAvailContacts(0, ABCOLS.LName) = "Last Name"
         fgAvailContacts(0, ABCOLS.Email) = "Email Address"
         fgAvailContacts(0, ABCOLS.Company) = "Company"
-        Dim iCount As Integer
-        lblContactCount.Text = CStr(iCount - 1) & " Contacts"
-
         'Hiding these columns in preparation for AddressGrid build
         fgAvailContacts.Cols(ABCOLS.Groups).Visible = False
         fgAvailContacts.Cols(ABCOLS.GrpCount).Visible = False
@@ -364,7 +353,6 @@ Public Class frmGrpUsers
         ' We keep the full associated data records in a temp dataview to make this process work.
         dv.RowFilter = "groups LIKE '%" & gName.Replace("'", "''") & "%'"
         dv.Sort = userSortItem
-        Dim cnt As Integer = dv.Table.Rows.Count
 
         ' Rows are deleted from the copy only; a deleted row leaves the view and abds keeps it.
         For Each dr As DataRowView In dv

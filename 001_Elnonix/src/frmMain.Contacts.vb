@@ -197,17 +197,12 @@ Partial Public Class frmMain
             Dim tcompany As String = uf.getCName
             Dim tcomments As String = uf.getComments
             Dim tgroups As String = uf.getGroups
-            Dim ttgroups As String = ""
-            If Not IsDBNull(tgroups) Then
-                ttgroups = tgroups
-            End If
-            Dim tcount As Integer = 0
+            Dim tgrpcount As Integer = 0
             ' groups is a "|"-separated list. "a|b|c" counts 3, and an empty string counts 0
             ' rather than the 1 that Split would return.
-            If ttgroups.Length > 0 Then
-                tcount = ttgroups.Split("|").Count
+            If tgroups.Length > 0 Then
+                tgrpcount = tgroups.Split("|").Count
             End If
-            Dim tgrpcount As Integer = tcount
 
             Dim doUpdate As Integer = -1
 

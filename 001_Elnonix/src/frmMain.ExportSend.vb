@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.ComponentModel
 Imports Elnonix.modGlobal
 
@@ -11,10 +10,8 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub cmdExportAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExportAll.Click
 
-        Dim strUsers As String = ""
-        strUsers = "First Name, Last Name, Email, Group, Company, Comments" + vbCrLf
+        Dim strUsers As String = "First Name, Last Name, Email, Group, Company, Comments" + vbCrLf
 
-        Dim stxCnt As Integer = 0
         Dim dvSource As DataView = New DataView(abds.Tables(0))
         ' The export follows the same sort the user picked for the grid, so row order in the file
         ' matches the screen.
@@ -155,7 +152,6 @@ Partial Public Class frmMain
                             foundit = True
                         End If
 
-                        Dim testAry() As String
                         If Not foundit Then
                             ' An empty or null groups value takes the name alone, so the stored
                             ' string never starts with "|".
@@ -165,8 +161,7 @@ Partial Public Class frmMain
                                 fgUsers.Rows(ixrow)("groups") += "|" + currentGrp
                             End If
                         End If
-                        testAry = Nothing
-                        testAry = CStr(fgUsers.Rows(ixrow)("groups")).Split("|")
+                        Dim testAry() As String = CStr(fgUsers.Rows(ixrow)("groups")).Split("|")
                         ' grpcount is the number of "|"-separated entries, for example 3 for
                         ' "A|B|C".
                         fgUsers.Rows(ixrow)("grpcount") = testAry.Length
@@ -419,7 +414,6 @@ Partial Public Class frmMain
         '**********************************************
 
         For ixCnt As Integer = lbSend.SelectedItems.Count - 1 To 0 Step -1
-            Dim srcAdd As String = lbSend.SelectedItems(ixCnt)
             lbSend.Items.Remove(lbSend.SelectedItems(ixCnt))
         Next
 

@@ -1,6 +1,5 @@
 Imports System.IO
 Imports c1.win.c1flexgrid
-Imports System.Drawing.Printing
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
@@ -133,8 +132,6 @@ Partial Public Class frmMain
         ' The LIKE filter is only a coarse pre-filter: "Ops" also matches a contact in "Ops Team".
         ' The loop below keeps only rows where one "|"-separated entry equals the group exactly.
         dvg.RowFilter = "groups like '%" & curGroup & "%'"
-        Dim dt As DataTable = dvg.Table
-        Dim cntRow As Integer = dt.Rows.Count
 
         For Each drw As DataRowView In dvg
             Dim myStr As String = drw("groups")

@@ -492,7 +492,6 @@ Partial Public Class frmMain
 
             ' F1944 -- reqrite to search for either the targeted group or a partial match
             dView.RowFilter = "groups like '%" + Replace(gText, "'", "''") + "%'"
-            Dim c As Integer = dView.Table.Rows.Count
             For Each dvRow As DataRowView In dView
                 Dim groups As String = dvRow("groups")
                 Dim found As Boolean = False

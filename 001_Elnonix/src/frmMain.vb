@@ -189,7 +189,7 @@ Partial Public Class frmMain
                             ' A name is added only when dupCheck against the names already passed
                             ' in returns False.
                             If Not dupCheck(eName, currentAdds) Then
-                                sendList = CStr(sendList + (fgUsers.Rows(i)("ename") & ";"))
+                                sendList = sendList + (fgUsers.Rows(i)("ename") & ";")
                             End If
                         End If
                     Next
@@ -231,7 +231,7 @@ Partial Public Class frmMain
                         If inGroup Then
                             Dim eName As String = CStr(fgUsers.Rows(i)("ename"))
                             If Not dupCheck(eName, currentAdds) Then
-                                sendList = CStr(sendList + (fgUsers.Rows(i)("ename") & ";"))
+                                sendList = sendList + (fgUsers.Rows(i)("ename") & ";")
                             End If
                         End If
                     Next
@@ -252,7 +252,7 @@ Partial Public Class frmMain
                         If company.Length > 0 AndAlso fgUsers.Rows(i)("company") = curCName Then
                             Dim eName As String = CStr(fgUsers.Rows(i)("ename"))
                             If Not dupCheck(eName, currentAdds) Then
-                                sendList = CStr(sendList + (fgUsers.Rows(i)("ename") & ";"))
+                                sendList = sendList + (fgUsers.Rows(i)("ename") & ";")
                             End If
                         End If
                     Next
