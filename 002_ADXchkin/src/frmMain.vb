@@ -40,10 +40,10 @@ Public Class frmMain
                             Dim checkVer As String = HXcon1.getADXUpgrade(chkin, sVer, cmode)
                             If checkVer.Length > 0 And checkVer.StartsWith(cmode) Then
                                 'get version number and see if we have a patch to apply
-                                Dim vArr As String = checkVer.Substring(3)
-                                If IsNumeric(vArr) Then
+                                Dim sBid As String = checkVer.Substring(3)
+                                If IsNumeric(sBid) Then
                                     upgradeAvailable = checkVer
-                                    bid = CInt(vArr)
+                                    bid = CInt(sBid)
                                 End If
                             End If
                             If upgradeAvailable <> "none" Then
@@ -71,12 +71,12 @@ Public Class frmMain
                                     Dim fi As New System.IO.FileInfo(myfile)
                                     If fi.Exists Then
                                         ' 12/11/2020 - need to run as administrator with appropriate workarounds
-                                        Dim proc1 As ProcessStartInfo
-                                        proc1 = New ProcessStartInfo()
-                                        proc1.Verb = "runas"
-                                        proc1.FileName = myfile
+                                        Dim startInfo As ProcessStartInfo
+                                        startInfo = New ProcessStartInfo()
+                                        startInfo.Verb = "runas"
+                                        startInfo.FileName = myfile
                                         Try
-                                            System.Diagnostics.Process.Start(proc1)
+                                            System.Diagnostics.Process.Start(startInfo)
                                         Catch ex As Exception
                                             AnalystRestart = False  ' if we get to this error, then we will not reopen analyst
                                             MsgBox("There was a problem with the downloaded install file: " & ex.Message, MsgBoxStyle.Information, "Analyst")
@@ -115,8 +115,7 @@ Public Class frmMain
         'call addressbook addview
         Dim addView As New Elnonix.frmMain
         'see if we have some type of address to edit?
-        Dim saddr As String = ""
-        addView.addStr = saddr
+        addView.addStr = ""
         addView.setPath = appPath
         addView.setType = False
         ' call addressbook addview with default values
