@@ -55,13 +55,13 @@ Public Class frmNewEdit
     Private Sub cmdOK_Click(sender As Object, e As EventArgs) Handles cmdOK.Click
         ' Input is trimmed and whitespace-only text is rejected, keeping the dialog open. Only
         ' this path sets isValid, so Cancel leaves it False and chkInput unchanged.
-        Dim iValida As String = Trim(tbText.Text)
-        If iValida.Length = 0 Then
+        Dim inputText As String = Trim(tbText.Text)
+        If inputText.Length = 0 Then
             MsgBox("You did not enter anything.", MsgBoxStyle.Information, "Analyst Data Exchange")
             tbText.Focus()
             Exit Sub
         End If
-        userInput = iValida
+        userInput = inputText
         dirtyFlag = True
         Me.Close()
     End Sub

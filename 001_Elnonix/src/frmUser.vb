@@ -297,7 +297,7 @@ Public Class frmUser
     Sub getFile(ByVal strOutput As String)
 
         Dim strFilename As String
-        Dim filePath As System.IO.StreamWriter = Nothing
+        Dim swExport As System.IO.StreamWriter = Nothing
 
         If exportPath.Length = 0 Then
             sfdExport.InitialDirectory = appPath
@@ -333,9 +333,9 @@ Public Class frmUser
 
         Try
 
-            filePath = System.IO.File.CreateText(strFilename)
-            filePath.Write(strOutput)
-            filePath.Flush()
+            swExport = System.IO.File.CreateText(strFilename)
+            swExport.Write(strOutput)
+            swExport.Flush()
 
 
         Catch ex As Exception
@@ -344,11 +344,11 @@ Public Class frmUser
 
         Finally
 
-            ' filePath stays Nothing when CreateText throws, so Close runs only on a writer that
+            ' swExport stays Nothing when CreateText throws, so Close runs only on a writer that
             ' was opened.
-            If Not filePath Is Nothing Then
+            If Not swExport Is Nothing Then
 
-                filePath.Close()
+                swExport.Close()
 
             End If
 
