@@ -490,7 +490,7 @@ Partial Public Class frmMain
         ' " No Filter", with its leading space, is the combo entry that shows every contact.
         If gText <> " No Filter" Then
 
-            ' F1944 -- reqrite to search for either the targeted group or a partial match
+            ' LIKE also finds names that hold the group's name; the loop keeps exact entries only.
             dView.RowFilter = "groups like '%" + Replace(gText, "'", "''") + "%'"
             For Each dvRow As DataRowView In dView
                 Dim groups As String = dvRow("groups")
@@ -505,7 +505,6 @@ Partial Public Class frmMain
                 End If
             Next
         End If
-        ' F1635 -- use the comn grid setup code instead of duplicates
         fgUsers.DataSource = dView
         setUserGrid()
         ' Rows.Count includes the grid's header row, hence the minus one. The label shows e.g. "12
